@@ -1,0 +1,5 @@
+Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
+    Inherits System.Windows.Forms.Form
+
+
+End Class
