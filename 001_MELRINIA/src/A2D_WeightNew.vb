@@ -39,7 +39,7 @@ Partial Public Class A2d_Weight
                     ' Option Strict Off converts the text after "RS485->" to an integer here.
                     ' Non-numeric text throws and ends in Do__S_t_o_p.
                     tempiRS485Address = tempsRS485Address
-                    If ActivateNewAddress_New(tempiRS485Address) = 0 Then
+                    If ActivateNewAddress_New(tempiRS485Address) < 0 Then
                         sFirstRS485Address = tempsRS485Address
                         MessageBox.Show("No response from address " + sFirstRS485Address + Chr(10) + Chr(13) + "Please select another address.", "Attention!!!", MessageBoxButtons.OK)
                         MenuItem64(iPrev_RS485Address - 1).Enabled = False

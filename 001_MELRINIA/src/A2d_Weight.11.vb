@@ -525,7 +525,7 @@ Partial Public Class A2d_Weight
         Dim Rd As String
         Dim i_BaudRate As Int32
         Try
-            Read_ELRELIO_WIM(cR115BaudRate, LBLWork, "0", Rd, cD115BaudRate)
+            Read_LCIC_WIM(cR115BaudRate, LBLWork, "0", Rd, cD115BaudRate)
             If IsNumeric2(Rd) Then
                 ' Going through Single accepts decimal text from the board.
                 i_BaudRate = Convert.ToInt32(Convert.ToSingle(Rd))
@@ -539,11 +539,11 @@ Partial Public Class A2d_Weight
             Else
                 ' A non-numeric reply or a failed read rewrites 115200 to the board, keeping the
                 ' board and iBaudRateCurBrd in step.
-                Write_ELRELIO_WIM(cW115BaudRate & CStr(115200) & vbCr, "115", LBLWork, "0", Rd)
+                Write_LCIC_WIM(cW115BaudRate & CStr(115200) & vbCr, "115", LBLWork, "0", Rd)
                 iBaudRateCurBrd = 115200
             End If
         Catch ex As Exception
-            Write_ELRELIO_WIM(cW115BaudRate & CStr(115200) & vbCr, "115", LBLWork, "0", Rd)
+            Write_LCIC_WIM(cW115BaudRate & CStr(115200) & vbCr, "115", LBLWork, "0", Rd)
             iBaudRateCurBrd = 115200
         End Try
     End Sub

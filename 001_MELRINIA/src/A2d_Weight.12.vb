@@ -9,7 +9,6 @@ Partial Public Class A2d_Weight
     ''' <summary>
     ''' Marks screen-shot slots that hold no weight yet.
     ''' </summary>
-    Private Const cfInitWgt_for_screenShot As Single = -99999.0!
 
     Public Function Get_Resolution_Format(ByVal Resolution_Index) As String
         Dim iLen As Integer

@@ -470,7 +470,7 @@ SSS0:
 
             If Flag_Apllication_Send_to_board_Hello Then
 
-                Do_High_Speed_ELRELIO_WIM_Command("/", sReply)
+                Do_High_Speed_LCIC_WIM_Command("/", sReply)
                 ' A hello reply without "/" followed by CR stops the communication. A valid reply
                 ' clears the message and records the tick count.
                 If sReply.IndexOf("/" & vbCr) < 0 Then

@@ -6,7 +6,7 @@ Partial Public Class A2d_Weight
     Dim sLastFocusControlName2 As String = ""
 
     Dim Flag_SaveConfigFile_LWM As Boolean = False
-    Dim Flag_TimeThreshold_Too_Large As Boolean = False
+    Friend Flag_TimeThreshold_Too_Large As Boolean = False
     Dim sModule As String = "A2d_Weight"
     Dim Flag_CTRL_H As Boolean = False
     Dim Flag_CTRL_X As Boolean = False
@@ -20,7 +20,7 @@ Partial Public Class A2d_Weight
     Dim Flag_Err_txtDelayAfterLine As Boolean = False
     Dim Flag_Err_txtBlockSize As Boolean = False
     Dim Flag_Err_txtTimeThreshold As Boolean = False
-    Dim Flag_CorrectTimeThreshold As Boolean = False
+    Friend Flag_CorrectTimeThreshold As Boolean = False
     Dim Flag_SaveFBF_paramToBoard As Boolean = False
     Dim Flag_To_Abort_read_Array As Boolean = False
     Dim ProgressBar_max As System.Int32 = 0
@@ -39,7 +39,7 @@ Partial Public Class A2d_Weight
     Dim fBlockSize As Single = 0
     Dim fBlockSize_min As Single = cMinEffectiveRate
     Dim fBlockSize_max As Single = 9999
-    Dim fTimeThreshold_min As Single = 0
+    Friend fTimeThreshold_min As Single = 0
     Dim fTimeThreshold_max As Single = 9999
     Dim Flag_Retry_Enabled As Boolean = False
     Public Flag_Retry_Clicked As Boolean = False

@@ -11,9 +11,7 @@ Partial Public Class A2d_Weight
     ''' <summary>
     ''' This write command pairs with the R904 block-size read.
     ''' </summary>
-    Const cW_BlockSize = "W904" + vbCr
 
-    Const cDeltaFactor As Single = 10.0
 
 
     Private Sub Read_Calib_Parameters_Monitor()

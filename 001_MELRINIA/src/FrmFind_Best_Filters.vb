@@ -841,7 +841,7 @@ Public Class FrmFind_Best_Filters
         txtFilter1.Text = key_sValue
         iFilter1_old = CInt(key_sValue)
 
-        toolTip1.SetToolTip(txtFilter2, "Old Value = " & key_sValue)
+        toolTip1.SetToolTip(txtFilter1, "Old Value = " & key_sValue)
         key_sValue = "2"
         txtFilter2.Text = key_sValue
         iFilter2_old = CInt(key_sValue)

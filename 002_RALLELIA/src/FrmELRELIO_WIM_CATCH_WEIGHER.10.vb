@@ -147,7 +147,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
             ' A reply with no CR, or with the CR first, is sent again via try_W_again. The counter
             ' allows at most five sends; any other outcome leaves the loop after one pass.
             Do
-                If Get_Response_From_ELRELIO(W_V, LW, sResponse) Then
+                If Get_Response_From_LCIC(W_V, LW, sResponse) Then
                     iRead = sResponse.IndexOf(vbCr)
                     If iRead >= 1 Then
                         sResponse = sResponse.Substring(0, iRead)
@@ -170,7 +170,7 @@ try_W_again:
             If DecSym <> "." Then
                 If W_Float_V.IndexOf(DecSym) > 0 Then W_Float_V = W_Float_V.Replace(DecSym, ".")
             End If
-            If Get_Response_From_ELRELIO(W_Float_V, LW, sResponse) Then
+            If Get_Response_From_LCIC(W_Float_V, LW, sResponse) Then
             End If
 
             ' The reply value lies between the echoed name and "OK". For W_V = "abc" and a reply
@@ -258,7 +258,7 @@ try_W_again:
                 ' The port is closed before it is opened again. The settings are 8 data bits, no
                 ' parity, one stop bit and a 4096 buffer.
                 m_CommPort.Close() : Port_Cont_Flag = False
-                m_CommPort.Open(m_ELRELIOPort, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+                m_CommPort.Open(m_LCICPort, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
                 Board_isBuzy_by_another_Application = False
 
             Catch ex As Exception

@@ -253,7 +253,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 
         Return False
     End Function
-    Public Sub If_i32Param_is_New_Then_Save_to_Board(ByVal txtBox As TextBox, ByVal fOld_param As Integer, ByVal W_Command As String, ByVal pbProgressBAR As ProgressBar)
+    Public Sub If_i32Param_is_New_Then_Save_to_Board(ByVal txtBox As TextBox, ByVal fOld_param As Integer, ByVal W_Command As String, ByVal pbProgressBAR As System.Windows.Forms.ProgressBar)
         Dim fNew_param As Integer
         Dim fEpsilon As Integer
         Dim sEnterChar As String
@@ -307,7 +307,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         If ChW_sisma_Exist_Flag = False Then
             Do
                 bReadAfterSave_Flag(cAChW_Sisma) = 1
-                Read_ELRELIO_WIM_TXTBOX(cAChW_Sisma, txtWork, ChW_Sisma, "99999", "0")
+                Read_LCIC_WIM_TXTBOX(cAChW_Sisma, txtWork, ChW_Sisma, "99999", "0")
                 If txtWork.Text = csChW_Sisma Then
                     ChW_sisma_Exist_Flag = True
                 Else

@@ -23,9 +23,9 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         Dim Flag_Connection As Integer = 0
 
 
-        If ChW_quarelio_Exist_Flag = False Then
-            If ChW_quarelio_Flag = True Then
-                If Do_liwQuarelio Then ChW_quarelio_Exist_Flag = True
+        If ChW_sisma_Exist_Flag = False Then
+            If ChW_sisma_Flag = True Then
+                If Do_LiwSisma Then ChW_sisma_Exist_Flag = True
             End If
         End If
 
@@ -109,7 +109,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
             If ex.Message = "Please initialize and open port before using this method" Then
                 m_CommPort.Close()
                 A2D_WGT_Flag = True
-                m_CommPort.Open(m_ELRELIOPort, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+                m_CommPort.Open(m_LCICPort, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
             Else
                 CommunicationTest(ex)
             End If
@@ -167,7 +167,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
             If ex.Message = "Please initialize and open port before using this method" Then
                 m_CommPort.Close()
                 A2D_WGT_Flag = True
-                m_CommPort.Open(m_ELRELIOPort, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+                m_CommPort.Open(m_LCICPort, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
             Else
                 CommunicationTest(ex)
             End If
@@ -238,7 +238,7 @@ Sltab_ok:
 
         ' Queued requests are acted on only once the check at the top has succeeded. Each flag is
         ' cleared after one run.
-        If ChW_quarelio_Exist_Flag Then
+        If ChW_sisma_Exist_Flag Then
 
             If RunStatistics_Test_Flag Then
                 Do_Statistics_Test_Process()

@@ -195,24 +195,24 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         Me.TabCalibration.Controls.Add(Me.LbLNameStatAver)
         Me.TabCalibration.Controls.Add(Me.LbLAverKalmanAver)
         Me.TabCalibration.Controls.Add(Me.LbLMaxKalmanAver)
-        Me.TabCalibration.Controls.Add(Me.LbLAverTalvotorAver)
-        Me.TabCalibration.Controls.Add(Me.LbLMaxAvCalvatixAver)
+        Me.TabCalibration.Controls.Add(Me.LbLAverJacobAver)
+        Me.TabCalibration.Controls.Add(Me.LbLMaxAvYefimAver)
         Me.TabCalibration.Controls.Add(Me.LbLAverKalmanCounter)
         Me.TabCalibration.Controls.Add(Me.LbLMaxKalmanCounter)
-        Me.TabCalibration.Controls.Add(Me.LbLAverTalvotorCounter)
-        Me.TabCalibration.Controls.Add(Me.LbLMaxAvCalvatixCounter)
+        Me.TabCalibration.Controls.Add(Me.LbLAverJacobCounter)
+        Me.TabCalibration.Controls.Add(Me.LbLMaxAvYefimCounter)
         Me.TabCalibration.Controls.Add(Me.LbLAverKalmanCap)
         Me.TabCalibration.Controls.Add(Me.LbLMaxKalmanCap)
-        Me.TabCalibration.Controls.Add(Me.LbLAverTalvotorCap)
-        Me.TabCalibration.Controls.Add(Me.LbLMaxAvCalvatixCap)
+        Me.TabCalibration.Controls.Add(Me.LbLAverJacobCap)
+        Me.TabCalibration.Controls.Add(Me.LbLMaxAvYefimCap)
         Me.TabCalibration.Controls.Add(Me.LbLAverKalmanSD)
         Me.TabCalibration.Controls.Add(Me.LbLMaxKalmanSD)
-        Me.TabCalibration.Controls.Add(Me.LbLAverTalvotorSD)
-        Me.TabCalibration.Controls.Add(Me.LbLMaxAvCalvatixSD)
+        Me.TabCalibration.Controls.Add(Me.LbLAverJacobSD)
+        Me.TabCalibration.Controls.Add(Me.LbLMaxAvYefimSD)
         Me.TabCalibration.Controls.Add(Me.LbLAverKalman)
         Me.TabCalibration.Controls.Add(Me.LbLMaxKalman)
-        Me.TabCalibration.Controls.Add(Me.LbLAverTalvotor)
-        Me.TabCalibration.Controls.Add(Me.LbLMaxAvCalvatix)
+        Me.TabCalibration.Controls.Add(Me.LbLAverJacob)
+        Me.TabCalibration.Controls.Add(Me.LbLMaxAvYefim)
         Me.TabCalibration.Controls.Add(Me.LbLCounterStatistiics)
         Me.TabCalibration.Controls.Add(Me.btnStartStatistics)
         Me.TabCalibration.Controls.Add(Me.GroupBox1)
@@ -408,27 +408,27 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         Me.LbLMaxKalmanAver.Text = "0"
         Me.LbLMaxKalmanAver.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.LbLMaxKalmanAver.Visible = False
-        Me.LbLAverTalvotorAver.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.LbLAverTalvotorAver.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.LbLAverTalvotorAver.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
-        Me.LbLAverTalvotorAver.ForeColor = System.Drawing.Color.Red
-        Me.LbLAverTalvotorAver.Location = New System.Drawing.Point(162, 136)
-        Me.LbLAverTalvotorAver.Name = "LbLAverTalvotorAver"
-        Me.LbLAverTalvotorAver.Size = New System.Drawing.Size(84, RJT_IN_OUT)
-        Me.LbLAverTalvotorAver.TabIndex = RJT_IN_OUT
-        Me.LbLAverTalvotorAver.Text = "0"
-        Me.LbLAverTalvotorAver.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.LbLMaxAvCalvatixAver.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.LbLMaxAvCalvatixAver.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.LbLMaxAvCalvatixAver.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
-        Me.LbLMaxAvCalvatixAver.ForeColor = System.Drawing.Color.Red
-        Me.LbLMaxAvCalvatixAver.Location = New System.Drawing.Point(278, 136)
-        Me.LbLMaxAvCalvatixAver.Name = "LbLMaxAvCalvatixAver"
-        Me.LbLMaxAvCalvatixAver.Size = New System.Drawing.Size(72, RJT_IN_OUT)
-        Me.LbLMaxAvCalvatixAver.TabIndex = 22
-        Me.LbLMaxAvCalvatixAver.Text = "0"
-        Me.LbLMaxAvCalvatixAver.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.LbLMaxAvCalvatixAver.Visible = False
+        Me.LbLAverJacobAver.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.LbLAverJacobAver.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.LbLAverJacobAver.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
+        Me.LbLAverJacobAver.ForeColor = System.Drawing.Color.Red
+        Me.LbLAverJacobAver.Location = New System.Drawing.Point(162, 136)
+        Me.LbLAverJacobAver.Name = "LbLAverJacobAver"
+        Me.LbLAverJacobAver.Size = New System.Drawing.Size(84, RJT_IN_OUT)
+        Me.LbLAverJacobAver.TabIndex = RJT_IN_OUT
+        Me.LbLAverJacobAver.Text = "0"
+        Me.LbLAverJacobAver.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.LbLMaxAvYefimAver.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.LbLMaxAvYefimAver.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.LbLMaxAvYefimAver.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
+        Me.LbLMaxAvYefimAver.ForeColor = System.Drawing.Color.Red
+        Me.LbLMaxAvYefimAver.Location = New System.Drawing.Point(278, 136)
+        Me.LbLMaxAvYefimAver.Name = "LbLMaxAvYefimAver"
+        Me.LbLMaxAvYefimAver.Size = New System.Drawing.Size(72, RJT_IN_OUT)
+        Me.LbLMaxAvYefimAver.TabIndex = 22
+        Me.LbLMaxAvYefimAver.Text = "0"
+        Me.LbLMaxAvYefimAver.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.LbLMaxAvYefimAver.Visible = False
         Me.LbLAverKalmanCounter.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.LbLAverKalmanCounter.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.LbLAverKalmanCounter.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
@@ -451,30 +451,30 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         Me.LbLMaxKalmanCounter.Text = "0"
         Me.LbLMaxKalmanCounter.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.LbLMaxKalmanCounter.Visible = False
-        Me.LbLAverTalvotorCounter.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.LbLAverTalvotorCounter.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.LbLAverTalvotorCounter.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
-        Me.LbLAverTalvotorCounter.ForeColor = System.Drawing.Color.Red
-        Me.LbLAverTalvotorCounter.Location = New System.Drawing.Point(157, 284)
-        Me.LbLAverTalvotorCounter.Name = "LbLAverTalvotorCounter"
-        Me.LbLAverTalvotorCounter.Size = New System.Drawing.Size(72, RJT_IN_OUT)
-        Me.LbLAverTalvotorCounter.TabIndex = 18
-        Me.LbLAverTalvotorCounter.Text = "0"
-        Me.LbLAverTalvotorCounter.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.LbLAverTalvotorCounter.UseMnemonic = False
-        Me.LbLAverTalvotorCounter.Visible = False
-        Me.LbLMaxAvCalvatixCounter.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.LbLMaxAvCalvatixCounter.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.LbLMaxAvCalvatixCounter.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
-        Me.LbLMaxAvCalvatixCounter.ForeColor = System.Drawing.Color.Red
-        Me.LbLMaxAvCalvatixCounter.Location = New System.Drawing.Point(278, 194)
-        Me.LbLMaxAvCalvatixCounter.Name = "LbLMaxAvCalvatixCounter"
-        Me.LbLMaxAvCalvatixCounter.Size = New System.Drawing.Size(72, RJT_IN_OUT)
-        Me.LbLMaxAvCalvatixCounter.TabIndex = 17
-        Me.LbLMaxAvCalvatixCounter.Text = "0"
-        Me.LbLMaxAvCalvatixCounter.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.LbLMaxAvCalvatixCounter.UseMnemonic = False
-        Me.LbLMaxAvCalvatixCounter.Visible = False
+        Me.LbLAverJacobCounter.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.LbLAverJacobCounter.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.LbLAverJacobCounter.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
+        Me.LbLAverJacobCounter.ForeColor = System.Drawing.Color.Red
+        Me.LbLAverJacobCounter.Location = New System.Drawing.Point(157, 284)
+        Me.LbLAverJacobCounter.Name = "LbLAverJacobCounter"
+        Me.LbLAverJacobCounter.Size = New System.Drawing.Size(72, RJT_IN_OUT)
+        Me.LbLAverJacobCounter.TabIndex = 18
+        Me.LbLAverJacobCounter.Text = "0"
+        Me.LbLAverJacobCounter.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.LbLAverJacobCounter.UseMnemonic = False
+        Me.LbLAverJacobCounter.Visible = False
+        Me.LbLMaxAvYefimCounter.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.LbLMaxAvYefimCounter.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.LbLMaxAvYefimCounter.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
+        Me.LbLMaxAvYefimCounter.ForeColor = System.Drawing.Color.Red
+        Me.LbLMaxAvYefimCounter.Location = New System.Drawing.Point(278, 194)
+        Me.LbLMaxAvYefimCounter.Name = "LbLMaxAvYefimCounter"
+        Me.LbLMaxAvYefimCounter.Size = New System.Drawing.Size(72, RJT_IN_OUT)
+        Me.LbLMaxAvYefimCounter.TabIndex = 17
+        Me.LbLMaxAvYefimCounter.Text = "0"
+        Me.LbLMaxAvYefimCounter.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.LbLMaxAvYefimCounter.UseMnemonic = False
+        Me.LbLMaxAvYefimCounter.Visible = False
         Me.LbLAverKalmanCap.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.LbLAverKalmanCap.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.LbLAverKalmanCap.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
@@ -497,27 +497,27 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         Me.LbLMaxKalmanCap.Text = "Max K"
         Me.LbLMaxKalmanCap.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.LbLMaxKalmanCap.Visible = False
-        Me.LbLAverTalvotorCap.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.LbLAverTalvotorCap.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.LbLAverTalvotorCap.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
-        Me.LbLAverTalvotorCap.ForeColor = System.Drawing.Color.Red
-        Me.LbLAverTalvotorCap.Location = New System.Drawing.Point(128, 72)
-        Me.LbLAverTalvotorCap.Name = "LbLAverTalvotorCap"
-        Me.LbLAverTalvotorCap.Size = New System.Drawing.Size(125, RJT_IN_OUT)
-        Me.LbLAverTalvotorCap.TabIndex = 14
-        Me.LbLAverTalvotorCap.Text = "Aver(MxMn)"
-        Me.LbLAverTalvotorCap.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.LbLMaxAvCalvatixCap.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.LbLMaxAvCalvatixCap.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.LbLMaxAvCalvatixCap.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
-        Me.LbLMaxAvCalvatixCap.ForeColor = System.Drawing.Color.Red
-        Me.LbLMaxAvCalvatixCap.Location = New System.Drawing.Point(266, 72)
-        Me.LbLMaxAvCalvatixCap.Name = "LbLMaxAvCalvatixCap"
-        Me.LbLMaxAvCalvatixCap.Size = New System.Drawing.Size(95, RJT_IN_OUT)
-        Me.LbLMaxAvCalvatixCap.TabIndex = RJT_UNDER_OVER
-        Me.LbLMaxAvCalvatixCap.Text = "MaxAver"
-        Me.LbLMaxAvCalvatixCap.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.LbLMaxAvCalvatixCap.Visible = False
+        Me.LbLAverJacobCap.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.LbLAverJacobCap.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.LbLAverJacobCap.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
+        Me.LbLAverJacobCap.ForeColor = System.Drawing.Color.Red
+        Me.LbLAverJacobCap.Location = New System.Drawing.Point(128, 72)
+        Me.LbLAverJacobCap.Name = "LbLAverJacobCap"
+        Me.LbLAverJacobCap.Size = New System.Drawing.Size(125, RJT_IN_OUT)
+        Me.LbLAverJacobCap.TabIndex = 14
+        Me.LbLAverJacobCap.Text = "Aver(MxMn)"
+        Me.LbLAverJacobCap.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.LbLMaxAvYefimCap.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.LbLMaxAvYefimCap.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.LbLMaxAvYefimCap.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
+        Me.LbLMaxAvYefimCap.ForeColor = System.Drawing.Color.Red
+        Me.LbLMaxAvYefimCap.Location = New System.Drawing.Point(266, 72)
+        Me.LbLMaxAvYefimCap.Name = "LbLMaxAvYefimCap"
+        Me.LbLMaxAvYefimCap.Size = New System.Drawing.Size(95, RJT_IN_OUT)
+        Me.LbLMaxAvYefimCap.TabIndex = RJT_UNDER_OVER
+        Me.LbLMaxAvYefimCap.Text = "MaxAver"
+        Me.LbLMaxAvYefimCap.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.LbLMaxAvYefimCap.Visible = False
         Me.LbLAverKalmanSD.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.LbLAverKalmanSD.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.LbLAverKalmanSD.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))

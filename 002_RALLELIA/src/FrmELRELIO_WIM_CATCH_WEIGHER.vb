@@ -12,7 +12,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Friend WithEvents LbLIntegration As System.Windows.Forms.Label
     Friend WithEvents LbLUnderCounter As System.Windows.Forms.Label
     Friend WithEvents LbLAverJacobAver As System.Windows.Forms.Label
-    Friend WithEvents ChkRejecting As System.Windows.Forms.CheckBox
     Friend WithEvents LbLMaxAvYefimAver As System.Windows.Forms.Label
     Friend WithEvents LbLNameStatAver As System.Windows.Forms.Label
     Friend WithEvents LbLNameStatStdDev As System.Windows.Forms.Label
@@ -36,7 +35,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Friend WithEvents btnStopStatistics As System.Windows.Forms.Button
     Friend WithEvents txtStaticWeightCalib As System.Windows.Forms.TextBox
     Friend WithEvents LbLMaxAvYefimCounter As System.Windows.Forms.Label
-    Friend WithEvents btnStop As System.Windows.Forms.Button
     Friend WithEvents ChkZeroUponSensorIN As System.Windows.Forms.CheckBox
     Friend WithEvents GrLogFileName As System.Windows.Forms.GroupBox
     Friend WithEvents LbLNewCorrectionFactorCap As System.Windows.Forms.Label
@@ -44,9 +42,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Friend WithEvents GrLogCounters As System.Windows.Forms.GroupBox
     Friend WithEvents LbLTotalCapLT_o As System.Windows.Forms.Label
     Friend WithEvents LbLAverJacobCounter As System.Windows.Forms.Label
-    Friend WithEvents lblErrMessage As System.Windows.Forms.Label
     Friend WithEvents GrStaticWeight As System.Windows.Forms.GroupBox
-    Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents btnLoggingPauseCont As System.Windows.Forms.Button
     Friend WithEvents LbLMaxKalmanCounter As System.Windows.Forms.Label
@@ -113,7 +109,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Friend WithEvents LbLInput1 As System.Windows.Forms.Label
     Friend WithEvents LbLFilter1 As System.Windows.Forms.Label
     Friend WithEvents LbLDurationInRange As System.Windows.Forms.Label
-    Friend WithEvents GrCurWeight As System.Windows.Forms.GroupBox
     Friend WithEvents txtDelayInRange As System.Windows.Forms.TextBox
     Friend WithEvents LbLFilter2 As System.Windows.Forms.Label
     Friend WithEvents txtDurationInRange As System.Windows.Forms.TextBox
@@ -124,12 +119,9 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Friend WithEvents LbLInput3 As System.Windows.Forms.Label
     Friend WithEvents LbLInput4 As System.Windows.Forms.Label
     Friend WithEvents GrBaudrate As System.Windows.Forms.GroupBox
-    Friend WithEvents LbLUnit As System.Windows.Forms.Label
     Friend WithEvents txtDelayOutOfRange As System.Windows.Forms.TextBox
-    Friend WithEvents LbLStabilityComments As System.Windows.Forms.Label
     Friend WithEvents txtDurationOutOfRange As System.Windows.Forms.TextBox
     Friend WithEvents GrOutputsTiming As System.Windows.Forms.GroupBox
-    Friend WithEvents ChkmodeStartsByReSet As System.Windows.Forms.CheckBox
     Friend WithEvents RBNormalyClose As System.Windows.Forms.RadioButton
     Friend WithEvents GrRejecting As System.Windows.Forms.GroupBox
     Friend WithEvents txtCorrectionFactor As System.Windows.Forms.TextBox
@@ -137,28 +129,22 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Friend WithEvents txtCorrectionFactor3 As System.Windows.Forms.TextBox
     Friend WithEvents LbLMultiResAZfactor As System.Windows.Forms.Label
     Friend WithEvents GrSensorPolarity As System.Windows.Forms.GroupBox
-    Friend WithEvents LbLStability As System.Windows.Forms.Label
     Friend WithEvents LbLErrorCode As System.Windows.Forms.Label
     Friend WithEvents LbLMark2 As System.Windows.Forms.Label
     Friend WithEvents LbLMark1 As System.Windows.Forms.Label
     Friend WithEvents LstbxHistoryWgt As System.Windows.Forms.ListBox
     Friend WithEvents TxtSensorPolarityIndex As System.Windows.Forms.TextBox
     Friend WithEvents LbLFail_Value As System.Windows.Forms.Label
-    Friend WithEvents LbLWeight As System.Windows.Forms.Label
     Friend WithEvents GrMark1 As System.Windows.Forms.GroupBox
     Friend WithEvents TxtSensorEndDelay As System.Windows.Forms.TextBox
     Friend WithEvents LbLFailCounter As System.Windows.Forms.Label
-    Friend WithEvents GrCommunication As System.Windows.Forms.GroupBox
     Friend WithEvents LbLOperator_parameters_Info As System.Windows.Forms.Label
     Friend WithEvents LbLOverCounter As System.Windows.Forms.Label
     Friend WithEvents GrMark2 As System.Windows.Forms.GroupBox
-    Friend WithEvents ChkWithPC As System.Windows.Forms.CheckBox
     Friend WithEvents LbLGeneralInfo As System.Windows.Forms.Label
     Friend WithEvents GrTotalWeight As System.Windows.Forms.GroupBox
     Friend WithEvents LbLRS485_address As System.Windows.Forms.Label
     Friend WithEvents LbLOverCounterName As System.Windows.Forms.Label
-    Friend WithEvents btnSuspendResume As System.Windows.Forms.Button
-    Friend WithEvents txtRS485address As System.Windows.Forms.TextBox
     Friend WithEvents GrErrors As System.Windows.Forms.GroupBox
     Friend WithEvents btnErrorClear As NineRays.Win.Widgets.MultimediaButton
     Friend WithEvents GrInputs As System.Windows.Forms.GroupBox
@@ -167,32 +153,25 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ''' Either one running long delays the other's next tick.
     ''' </summary>
     Friend WithEvents TimerMainLoop As System.Windows.Forms.Timer
-    Friend WithEvents GrPortName As System.Windows.Forms.GroupBox
     Friend WithEvents LstbxHistory As System.Windows.Forms.ListBox
-    Friend WithEvents LbLShortPortName As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents BtnClearTotalWeight As System.Windows.Forms.Button
     Friend WithEvents LbLOutput4 As System.Windows.Forms.Label
     Friend WithEvents btnUnDoAllChanges As NineRays.Win.Widgets.MultimediaButton
     Friend WithEvents LbLOutput3 As System.Windows.Forms.Label
     Friend WithEvents btnSaveToBoard As NineRays.Win.Widgets.MultimediaButton
-    Friend WithEvents GrAutoZero As System.Windows.Forms.GroupBox
     Friend WithEvents LbLOutput2 As System.Windows.Forms.Label
-    Friend WithEvents chkAutoZeroAct As System.Windows.Forms.CheckBox
     Friend WithEvents LbLOutput1 As System.Windows.Forms.Label
     Friend WithEvents LbLStartOperate As System.Windows.Forms.Label
     Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
     Friend WithEvents txtShow_Reliability_Estimate As System.Windows.Forms.TextBox
     Friend WithEvents GrOutputs As System.Windows.Forms.GroupBox
-    Friend WithEvents txtAutoZero_TimeLimit As System.Windows.Forms.TextBox
     Friend WithEvents DLEDResultWeight As NineRays.Win.Widgets.DigitalLED
-    Friend WithEvents ChkGetResultsimmediately As System.Windows.Forms.CheckBox
     Friend WithEvents btnStartOperate As NineRays.Win.Widgets.MultimediaButton
     Friend WithEvents TabGeneral As System.Windows.Forms.TabPage
     Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
     Friend WithEvents txtMaxTimeOnScale As System.Windows.Forms.TextBox
     Friend WithEvents GrHistory As System.Windows.Forms.GroupBox
-    Friend WithEvents txtZeroMax As System.Windows.Forms.TextBox
     Friend WithEvents GrResultWeight As System.Windows.Forms.GroupBox
     Friend WithEvents txtSensorMaxTime As System.Windows.Forms.TextBox
     Friend WithEvents GrEstimates As System.Windows.Forms.GroupBox
@@ -200,29 +179,24 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Friend WithEvents TabOperate As System.Windows.Forms.TabPage
     Friend WithEvents txtMinTimeOnScale As System.Windows.Forms.TextBox
     Friend WithEvents LbLFreeSensor As System.Windows.Forms.Label
-    Friend WithEvents txtZeroMin As System.Windows.Forms.TextBox
     Friend WithEvents LbLCorrectionFactor As System.Windows.Forms.Label
     Friend WithEvents btnStartStatistics As System.Windows.Forms.Button
     Friend WithEvents btnSaveToBoardCorrFactor As System.Windows.Forms.Button
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents GrWeight_Limits As System.Windows.Forms.GroupBox
     Friend WithEvents GrCorrectionFactor2 As System.Windows.Forms.GroupBox
-    Friend WithEvents LbLUnit_AutoTare_TimeLimit As System.Windows.Forms.Label
     Friend WithEvents LbLDynWgtAfterCorrection As System.Windows.Forms.Label
     Friend WithEvents LbLCorrectionCounter As System.Windows.Forms.Label
-    Friend WithEvents LbLUnit_TareMin As System.Windows.Forms.Label
     Friend WithEvents btnRunCalibProcess As System.Windows.Forms.Button
     Friend WithEvents LED_CW_Wgt As NineRays.Win.Widgets.DigitalLED
     Friend WithEvents txtMaxWeight As System.Windows.Forms.TextBox
     Friend WithEvents DLED_CurWgt As NineRays.Win.Widgets.DigitalLED
-    Friend WithEvents LbLUnit_TareMax As System.Windows.Forms.Label
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents txtIntegration As System.Windows.Forms.TextBox
     Friend WithEvents LbLAdvanced As System.Windows.Forms.Label
     Friend WithEvents TabCalibration As System.Windows.Forms.TabPage
     Friend WithEvents LbLMaxWeight As System.Windows.Forms.Label
     Friend WithEvents TabOperatorParamrters As System.Windows.Forms.TabPage
-    Friend WithEvents LbLZeroMax As System.Windows.Forms.Label
     Friend WithEvents LbLIgnoreOUT_time_ms As System.Windows.Forms.Label
     Friend WithEvents txtSensorTimeout As System.Windows.Forms.TextBox
     Friend WithEvents txtVolumeItems As System.Windows.Forms.TextBox
@@ -231,7 +205,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Friend WithEvents LbLMinTBS As System.Windows.Forms.Label
     Friend WithEvents txtWork As System.Windows.Forms.TextBox
     Friend WithEvents LBLWork2 As System.Windows.Forms.Label
-    Friend WithEvents LBLWork As System.Windows.Forms.Label
     Friend WithEvents Label13 As System.Windows.Forms.Label
     Friend WithEvents TbC_CHW_Parameters As System.Windows.Forms.TabControl
     Friend WithEvents txtTBS As System.Windows.Forms.TextBox
@@ -239,7 +212,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Friend WithEvents txtMinWeight As System.Windows.Forms.TextBox
     Friend WithEvents txtExtra_Time As System.Windows.Forms.TextBox
     Friend WithEvents LbLExtra_Time As System.Windows.Forms.Label
-    Friend WithEvents LbLAutoTare_TimeLimit As System.Windows.Forms.Label
     Friend WithEvents GrLargeBoxes As System.Windows.Forms.GroupBox
     Friend WithEvents GrBetween_Sensors As System.Windows.Forms.GroupBox
     Friend WithEvents LbLMaxKalmanAver As System.Windows.Forms.Label
@@ -248,7 +220,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Friend WithEvents GrOn_scale_Time As System.Windows.Forms.GroupBox
     Friend WithEvents btnManualZero As NineRays.Win.Widgets.MultimediaButton
     Friend WithEvents LbLLastcounter As System.Windows.Forms.Label
-    Friend WithEvents ContextMenuSelectAddress As System.Windows.Forms.ContextMenu
     Friend WithEvents GrTimingLastcounter As System.Windows.Forms.GroupBox
     Friend WithEvents LbLWgt_is_Normal As System.Windows.Forms.Label
     Friend WithEvents LbLWgt_is_Lower As System.Windows.Forms.Label
@@ -272,22 +243,14 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Friend WithEvents LbLHeard As System.Windows.Forms.Label
     Friend WithEvents txtDecimator As System.Windows.Forms.TextBox
     Friend WithEvents LbLSensorMinTime As System.Windows.Forms.Label
-    Friend WithEvents LbLDecimator As System.Windows.Forms.Label
-    Friend WithEvents txtFilter2 As System.Windows.Forms.TextBox
-    Friend WithEvents txtFilter1 As System.Windows.Forms.TextBox
-    Friend WithEvents GrFiltering As System.Windows.Forms.GroupBox
     Friend WithEvents txtSensorMinTime As System.Windows.Forms.TextBox
-    Friend WithEvents LbLZeroMin As System.Windows.Forms.Label
 
     ''' <summary>
     ''' Dim at class level is Private. Every field declared this way is visible only inside this
     ''' form class.
     ''' </summary>
-    Dim iSelected_index As Integer
     ' Logging
     Dim Flag_Logg_Select_File As Boolean
-    Dim Flag_Logg_User_Action As Boolean
-    Dim Flag_Logg_Serial_number As Boolean
     Const cLogg_User_Action_Text As String = "True"
 
     ''' <summary>
@@ -298,13 +261,11 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const csLoggClear As String = "Clear"
 
 
-    Dim Flag_Logg_Simulation_Result As Boolean
     Dim Logg_Simulation_Counter As Integer
     Dim Flag_Logg_StartTrue_StopFalse2 As Boolean
     Dim Flag_Logging_Stop As Boolean
     Dim Flag_Logging_Save_and_Stop As Boolean
     Dim Flag_Logg_Clear As Boolean
-    Dim Logg_Clear_Start_Time As Integer
     Dim iLoggCounter As Integer
     Dim iLoggFileNum As Integer
     Dim iSavedButtonLoggingCounter As Integer
@@ -318,12 +279,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Dim LoggArr_Wgt() As Single
     Dim LoggArr_Timing_Err() As String
     Dim LoggRejectPreffix() As Char
-    Dim sLoggCur_Timing_Err As String
-    Dim sLoggCur_Err As String
 
-    Dim cMsgLogFileCantBeSaved_ItIsUsedByOtherAppl As Object
-    Dim cMsgGraphFileCantBeSaved_ItIsUsedByOtherAppl As Object
-    Dim BackColor4Rejects As System.Drawing.Color
 
     Dim StartErrTextBox As TextBox
     Dim rbBoardReject As RadioButton
@@ -351,33 +307,18 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const csAppl_is_STOPPED As String = "Application is STOPPED (able to change parameters, not ready to get results)"
     Dim Timing() As STRU_Timing
     Dim SplittedT() As String
-    Dim iLastTimingIndex As Integer
-    Dim sModule As String
     Dim iActivateNewAddress As Integer
     Dim iStartError_time As Integer
-    Friend MenuItem64() As System.Windows.Forms.MenuItem
     Dim ManualZeroMsgbox As String
 
-    Dim iStart_Pause_time As Integer
     Dim Flag_pause As Boolean
 
-    Dim ManualZeroToolTipInStatic As String
-    Dim ManualZeroToolTipInStaticLbL As String
 
-    Dim sToolTipForStaticMode As String
-    Dim sToolTipForDynamicMode As String
 
-    Dim sCard_VersionfromMode As String
-    Dim iCard_VersionfromMode As Integer
-    Dim iCard_VersionfromModeMin As Integer
-    Dim iCard_VersionfromModeMax As Integer
 
-    Dim Flag_Manual_zero As Boolean
 
     Dim Timer_Loop_counter As Integer
     Dim Start_Timer_Loop_counter As Integer
-    Dim LbLInfo_Left_L As Integer
-    Dim LbLInfo_Left_R As Integer
 
     Const cfErrWeight As Single = -900
     Const csManualZeroEnabled As String = "Manual zero is enabled by Input1 on for 2 secods"
@@ -385,14 +326,11 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const csStaticMode As String = "Static mode"
     Const csDynamicMode As String = "Dynamic mode"
 
-    Dim iMode_flag As Boolean
 
     Dim sCommand_n_Result As String
     Dim iCommand_n_Result As Integer
     Dim Cmd_n_FName As String
-    Dim iStartError As Integer
     Dim Flag_Stop_Operate_Log_File As Boolean
-    Dim Stop_Operate_Log_File_Time As Integer
 
     ''' <summary>
     ''' A Date field holds DateTime.MinValue until it is assigned.
@@ -402,7 +340,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const csStopOperateTooltip As String = "'Stop' is not enabled while logging." & Chr(10) & Chr(13) & _
     "Click 'Stop Log' in order to re-enable the 'Stop' button."
 
-    Dim fTotalWgt_result As Single
     ''' <summary>
     ''' The two graph layouts end at the same bottom edge: 166 + 170 = 336 and 88 + 248 = 336.
     ''' Changing one top or height without the other moves that edge.
@@ -416,12 +353,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const csCXX_WeigherModeStartsAutomatically As String = _
     "Weigher-mode starts automatically upon card reset"
     Dim Prev_tab_index As Integer
-    Dim SaveCorrectionFactorToboard_Flag As Boolean
     Const fZERO As Single = 0.0001
-    Dim bReadAfterSave_Flag() As Byte
-    Dim iProgressBAR_Save_Delay As Integer
-    Dim Flag_Board_must_to_do_Reset As Boolean
-    Dim iTime_SavetoBoard() As Integer
 
     ''' <summary>
     ''' Display texts for the two sensor polarity radio buttons, which go with register 828.
@@ -439,8 +371,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cDSensorPolarityIndex As String = "1"
 
     Dim iSensorPolarityIndex As Integer
-    Dim iSensorPolarityIndex_min As Integer
-    Dim iSensorPolarityIndex_max As Integer
 
     '*************************************************************************
     Public m_ELRELIOPort As Integer
@@ -453,13 +383,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Dim gfCurResolution As Single
     Dim giResolIndex As Integer
     Dim fStableDeltaWeight As Single
-    Dim fStableDeltaWeightMin As Single
-    Dim fStableDeltaWeightMax As Single
-    Dim f_AutoZero_TimeLimit_Min As Single
-    Dim f_Autozero_TimeLimit_Max As Single
-    Public fMaximumLoad As Single
 
-    Dim RS485address_Flag As Boolean
     Dim Flag_LstbxHistory_KeyDown As Boolean
     Dim eKeyLstHist As System.Windows.Forms.KeyEventArgs
 
@@ -467,21 +391,13 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Friend AutoFileName As String
     '****************************************************
     Public Const cELRELIO_Readings As String = "\ELRELIO_Readings"
-    Dim Flag_User_clicked_Stop_Operate As Boolean
     Dim LastPath As String
 
     Dim sLOG_Dir As String
     Dim DT_TrainEnd As Date
-    Dim Flag_CreateLogFile_Name As Boolean
-    Public Flag_UserClosesApplication As Boolean
-    Public Flag_UserClosesApplLogUnsaved As Boolean
-    Public Flag_CreateLogFile As Boolean
-    Dim sPL_MN As String
     Const csStartLog As String = "Start Log"
     Const csStopLog As String = "Save Log"
-    Dim btnStartLog_StartFaceColor As Color
     Dim btnStartLog_StopFaceColor As Color
-    Dim SaveToLog_Flag2 As Boolean
 
     ''' <summary>
     ''' Single stores whole numbers exactly only up to 16,777,216 (2^24). A serial number above that
@@ -491,13 +407,8 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Dim LogArr_Wgt() As Single
     Dim LogArr_Timing_Err() As String
     Dim LogRejectPreffix() As Char
-    Dim sLogCur_Timing_Err As String
-    Dim sLogCur_Err As String
     Dim LogArrIndex As Integer
     Dim LogArrFirstIndex As Integer
-    Dim LogCaW_File_Name As String
-    Dim LogCaW_Auto_Name As String
-    Dim LogCaW_Auto_Name_Message As String
     Dim LogStart_DateTime As Date
     Dim LogStop_DateTime As Date
     Dim LogTotal_counter As Integer
@@ -505,34 +416,21 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Dim LogUnder_counter As Integer
     Dim Log_Over_counter As Integer
     Dim Flag_Show_details_when_StartOp As Boolean
-    Dim bStartOperate_Was_True As Boolean
     Const csClickStopOperate As String = "First you should click 'Stop' in Operate Tab"
     Const csClickStartOperate As String = "First you should click 'Start' in Operate Tab"
     Dim iFL_St As Integer
     Dim fStdDevResult As Single
     Dim fAverageResult As Single
     Dim OKCorrectionFactor_Flag2 As Boolean
-    Dim fBoardCorrFactor As Single
 
-    Dim iStDevCounter() As Integer
-    Dim fCurStDev() As Single
     Dim fMaxAvYefim As Single
     Dim fAverJacob As Single
-    Dim fMinAv As Single
-    Dim fMaxKalman As Single
-    Dim fAverKalman As Single
 
     Dim fMaxAvYefimAver As Single
     Dim fAverJacobAver As Single
-    Dim fMinAvAver As Single
-    Dim fMaxKalmanAver As Single
-    Dim fAverKalmanAver As Single
 
     Dim fMaxAvYefimSum2 As Single
     Dim fAverJacobSum2 As Single
-    Dim fMinAvSum2 As Single
-    Dim fMaxKalmanSum2 As Single
-    Dim fAverKalmanSum2 As Single
 
     Dim iCounterStatmath As Integer
     Dim iCounterStatmath2 As Integer
@@ -572,20 +470,11 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 
     Const csErrMessageClickAdvanced_Stop As String = "First click 'Stop Statistics' in Tab Advanced"
 
-    Dim sTab As String
-    Dim X_TabOperate As Integer
-    Dim Y_TabOperate As Integer
-    Dim XShowDetails_TabOperate As Integer
-    Dim YShowDetails_TabOperate As Integer
-    Dim ClearTotalSummery_Flag As Boolean
     ''' <summary>
     ''' Declared Single despite the i prefix, so fractional filter values are kept as they are.
     ''' </summary>
     Dim iMaxDeltaWeightFilter As Single
     Dim iZeroWeightFilter As Single
-    Dim LevelBarColors() As System.Drawing.Color
-    Dim NumberOfLevelBars As Integer
-    Dim ErrorClear_Flag As Boolean
     Dim iCHW_ErrorCode As Integer
     ''' <summary>
     ''' History weights with their own youngest and oldest indices, kept apart from the filter
@@ -595,7 +484,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Dim iYoungest_index As Integer
     Dim iOldest_index As Integer
     Dim sCurrentTabName As String
-    Dim iSP_Changed_StartTime As Integer
     Const ciSP_Not_Changed As Integer = 0
     Const ciSPBackColor_Changed As Integer = 2
 
@@ -608,50 +496,11 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Dim iMaxItemsLastGraph As Integer
     Const ci_MaxItemsLastGraph As Integer = 50
     Dim DLED_CurWgt_StartTime As Integer
-    Dim OutputColorON As Color
-    Dim OutputColorOFF As Color
-    Dim InputColorON As Color
-    Dim InputColorOFF As Color
-    Dim LbLGeneralInfo_Text_EndOperate As String
-    Dim LbLGeneralInfo_Text_EndAdvanced As String
-    Dim LbLGeneralInfo_Text As String
-    Dim iWgt_result_PrevCounter As Integer
-    Dim iWgt_result_counter As Integer
-    Dim iStartWgt_result_counter As Integer
-    Dim miOuputResult As Integer
-    Dim sOutputsPrev As String
-    Dim sInputsPrev As String
-    Dim sInput2Prev As String
-    Dim sInput2Curr As String
-    Dim Flag_Static_Mode As Boolean
-    Dim fResultWeight As Single
 
     '*****************************************************************
-    Dim fSumPassT As Single
-    Dim iCounterPassT2 As Integer
-    Dim fSumFailT As Single
-    Dim fSumUnderT As Single
-    Dim iCounterUnderT As Integer
-    Dim fSumTotalT As Single
-    Dim iCounterTotalT As Integer
 
-    Dim fSumPassLast As Single
 
-    Dim iCounterPassLast As Integer
-    Dim fSumFailLast As Single
-    Dim iCounterFailLast As Integer
-    Dim fSumOverLast As Single
-    Dim iCounterOverLast As Integer
-    Dim fSumUnderLast As Single
-    Dim iCounterUnderLast As Integer
 
-    Dim fAverageTotalLast As Single
-    Dim fSumTotalLast As Single
-    Dim iCounterTotalLast As Integer
-    Dim fAveragePassLast As Single
-    Dim fAverageFailLast As Single
-    Dim fAverageUnderLast As Single
-    Dim fAverageOverLast As Single
 
     Dim fGraph_DeltaH As Single
     Dim fGraph_MinWgt As Single
@@ -666,14 +515,11 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Dim fWgt_int As Single
     Dim fWgt_Frac As Single
 
-    Dim gfWgt_current As Single
-    Dim gfWgt_prev As Single
     ''' <summary>
     ''' Buffer length for the external weight filter. The youngest and oldest indices must stay
     ''' inside the 200 slots of fExtFTR_WGT.
     ''' </summary>
     Const ciExternFilterWgtSize As Integer = 200
-    Dim fExtFTR_WGT() As Single
     Dim iExtFTR_WGT_yungest_index As Integer
     Dim iExtFTR_WGT_oldest_index As Integer
     ''' <summary>
@@ -683,22 +529,17 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ''' </summary>
     Dim fExtFTR_WGT_SUM As Single
     Dim fExtFTR_WGT_PrevSUM As Single
-    Dim bExtFTR_WGT_BufferFULL_Flag As Boolean
     Dim iG As Integer
 
-    Dim Glob_sR() As String
     Dim Glob_sR4Graph() As String
     Dim Glob_sR4GraphWgtEvents() As Single
 
     Dim Last_SummeryCounter As Integer
-    Dim iStartStaticWeightTime As Integer
     ''' <summary>
     ''' Time limit for collecting a static weight. The manual-zero message above also speaks of 2
     ''' seconds.
     ''' </summary>
     Const iLimitStaticWeightTime As Integer = 2000
-    Dim fSumStaticWeight As Single
-    Dim fCurStaticWeight As Single
     Dim iCounterSumStaticWeight As Integer
     Dim RunStatistics_Test_Flag As Boolean
     Dim RunOperate_Flag As Boolean
@@ -707,8 +548,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Dim SaveToBoardCorrectionFactor_flag As Boolean
     Dim ManualStaticWeight_flag As Boolean
 
-    Dim ChW_sisma_Exist_Flag As Boolean
-    Dim ChW_sisma_Flag As Boolean
     Dim ChW_sismaStartTime As Integer
     Const ciChW_sismaLimitTime As Integer = 10000
     Dim ChW_sismatext As String
@@ -717,8 +556,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cDChW_Sisma As String = "0"
     Const csChW_Sisma As String = "130658"
     Dim ChW_Sisma As Integer
-    Dim ChW_Sisma_min As Integer
-    Dim ChW_Sisma_max As Integer
 
     Dim UnReFilter1 As String
     Dim UnReFilter2 As String
@@ -761,9 +598,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ''' <summary>
     ''' A VB Collection is 1-based. Item(1) is the first entry, and Item(0) raises an error.
     ''' </summary>
-    Dim Coll As Collection
     Dim RejectColl As Collection
-    Dim Font_ChkmodeStartsByReSet As Font
     Dim SaveToBoardCounter As Integer
     Dim LbLFilter1_Text As String
     Dim LbLFilter2_Text As String
@@ -772,14 +607,11 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Dim lblDecimatorD_Text As String
     Dim MouseDown_True__Up_False_Flag As Boolean
     Dim Control_B As Boolean
-    Dim TimeoutCounter As Integer
-    Dim Is_Default_Value As Boolean
 
     Const Show_frequency As Integer = 5
     Dim fCard_version As Single
     Dim contr As System.Windows.Forms.Control
     Dim fResponse As Single
-    Dim Timer_counter As Integer
     Dim Cursor_X As Integer
     Dim Cursor_Y As Integer
     Dim Cursor_Xb As Integer
@@ -792,22 +624,9 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Dim DataD_are_changed_Flag As Boolean
     Dim Data_are_changed_Flag As Boolean
     Dim Stability_Flag As Boolean
-    ''' <summary>
-    ''' The A/D limits and current A/D value are Long, so they hold raw readings beyond the Integer
-    ''' range.
-    ''' </summary>
-    Dim Max_A2D As Long
-    Dim Min_A2D As Long
     Dim iFilter1 As Integer
     Dim iFilter2 As Integer
     Dim iDecimator As Integer
-    Dim iFilter1Min As Integer
-    Dim iFilter2Min As Integer
-    Dim iDecimatorMin As Integer
-    Dim iFilter1Max As Integer
-    Dim iFilter2Max As Integer
-    Dim iDecimatorMax As Integer
-    Dim ProgressBar_max As Integer
 
     ''' <summary>
     ''' The default of 100 sits inside the range 1 to 1000.
@@ -834,18 +653,10 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 
     Const SendResultImmediatelly As Integer = 4
 
-    Dim iStart_by_PC_only_Card As Integer
-
-    Dim iStartEnd_by_Input1_on_off_Card As Integer
-    Dim iStartByInp1on_EndByInp2onCard As Integer
-    Dim iSendResultImmediatelly_Card As Integer
 
 
-    Dim iStart_by_PC_only_PC As Integer
 
-    Dim iStartEnd_by_Input1_on_off_PC As Integer
-    Dim iStartByInp1on_EndByInp2on_PC As Integer
-    Dim iSendResultImmediatelly_PC As Integer
+
 
 
     '*****************************************************************
@@ -857,18 +668,11 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     '--------------------------------
 
     Dim sCard_version As String
-    Dim Activated_form_Flag As Boolean
     Dim Detected_Driver As String
 
     Dim m_IsELRELIOFound As Boolean
-    Public cMaxNumberOfPorts As Integer
-    Public RealMaxNumberOfPorts As Integer
     Dim NumDevs As Integer
-    Public Serial_Number() As String
 
-    Dim PortType As String
-    Dim CommunicationStatus As Boolean
-    Dim NotNumberCounter As Integer
 
     Const cNewBaudRate_WarningLeft As String = "Are you sure you want to change the Baud Rate to"
     ''' <summary>
@@ -877,78 +681,39 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ''' </summary>
     Const cNewBaudRate_WarningRight As String = _
     Chr(13) & "(this will cause a card reset)?"
-    Dim New_baudRate_Flag As Boolean
     Dim iNewBaudRate As Integer
 
 
     ''' <summary>
     ''' Register 301 for the RS485 address defaults to "0".
     ''' </summary>
-    Const cA_RS485_address As Integer = 301
-    Const cW_RS485_address As String = "W301" & Chr(13)
     Const cD_RS485_address As String = "0"
 
-    Dim i_RS485_address As Integer
-    Dim i_RS485_address_Min As Integer
-    Dim i_RS485_address_Max As Integer
 
     Dim Filling_By As Integer
     Const Filling_By_Weight As Integer = 1
     Const Filling_By_Time As Integer = 2
 
-    Dim Setpoint_toolTip_Flag As Boolean
 
-    Dim i_FiLL_by As Integer
-    Public i_FiLL_by_Start As Integer
-    Dim i_Option1 As Integer
-    Dim i_Option1_Start As Integer
     Public f_BufferSize As Single
-    Dim f_BufferSize_Min As Single
-    Dim f_BufferSize_Max As Single
     Public f_Setpoint1 As Single
-    Dim f_Setpoint1_Min As Single
-    Dim f_Setpoint1_Max As Single
     Public f_Setpoint2 As Single
-    Dim f_Setpoint2_Min As Single
-    Dim f_Setpoint2_Max As Single
     Public f_Setpoint3 As Single
-    Dim f_Setpoint3_Min As Single
-    Dim f_Setpoint3_Max As Single
     ''' <summary>
     ''' The setpoint index and its limits are Single. A value such as 1.5 is accepted here without
     ''' any rounding.
     ''' </summary>
     Public i_Setpoint_Index As Single
-    Dim i_Setpoint_Index_Min As Single
-    Dim i_Setpoint_Index_Max As Single
     Public f_SlowSpeedAmount As Single
-    Dim f_SlowSpeedAmount_Min As Single
-    Dim f_SlowSpeedAmount_Max As Single
     Public f_StartFromNumber As Single
-    Dim f_StartFromNumber_Min As Single
-    Dim f_StartFromNumber_Max As Single
     Public f_TareHiLimit As Single
-    Dim f_TareHiLimit_Min As Single
-    Dim f_TareHiLimit_Max As Single
     Public f_TareLoLimit As Single
-    Dim f_TareLoLimit_Min As Single
-    Dim f_TareLoLimit_Max As Single
     Public f_DeltaTime As Single
-    Dim f_TareTime_Min As Single
-    Dim f_TareTime_Max As Single
     Public f_StabilizationTimeout As Single
-    Dim f_TareTimeout_Min As Single
-    Dim f_TareTimeout_Max As Single
     Public f_Limit_in_procent As Single
-    Dim f_Limit_in_procent_Min As Single
-    Dim f_Limit_in_procent_Max As Single
     Public f_WeightInterval As Single
-    Dim f_WeightInterval_Min As Single
-    Dim f_WeightInterval_Max As Single
     Public f_Fill_Timeout As Single
     Dim f_Fill_Timeout_sec As Single
-    Dim f_Fill_Timeout_Min As Single
-    Dim f_Fill_Timeout_Max As Single
 
     Public i_AutoTareAct_Fill As Integer
     Dim txt_AutoTareAct_Fill As Integer
@@ -957,11 +722,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Public i_AutoCorrection As Integer
     Dim txt_AutoCorrection As Integer
 
-    Dim Library_File_name As String
-    Dim Flag_Do_UnDo As Boolean
-    Dim Flag_Stop_Delay_with_flash As Boolean
 
-    Dim Flag_Zero_Noise2 As Integer
     ''' <summary>
     ''' The No state is 0, which is also the Integer default for Flag_Zero_Noise2. Start and Yes are
     ''' 10 and 11.
@@ -973,29 +734,14 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const csLast_BOX As String = "Last Box"
 
     Dim f_Threshold As Single
-    Dim f_Threshold_Min As Single
-    Dim f_Threshold_Max As Single
     Dim f_ScaleWidth As Single
-    Dim f_ScaleWidth_Min As Single
-    Dim f_ScaleWidth_Max As Single
 
     Dim i_Wim_Timeout As Integer
-    Dim i_Wim_Timeout_Min As Integer
-    Dim i_Wim_Timeout_Max As Integer
     Dim f_WIM_KOEF As Single
-    Dim f_WIM_KOEF_Min As Single
-    Dim f_WIM_KOEF_Max As Single
     Dim i_SpeedFilter As Integer
-    Dim i_SpeedFilter_Min As Integer
-    Dim i_SpeedFilter_Max As Integer
     Dim i_ZeroFilter As Integer
-    Dim i_ZeroFilter_Min As Integer
-    Dim i_ZeroFilter_Max As Integer
     Dim f_MaxSpeed As Single
-    Dim f_MaxSpeed_Min As Single
-    Dim f_MaxSpeed_Max As Single
     Dim i_WIM_WITH_PC_D As Integer
-    Dim i_WIM_PARAM40_D As Integer
     Dim i_AutoTareAct As Integer
     Dim txt_AutoTareAct As Integer
     ''' <summary>
@@ -1019,16 +765,10 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Public Const cW_WIM_AUTOZERO_WGT_UP_N As String = "W1049" & Chr(13)
     Public Const cW_WIM_AUTOZERO_TIME_SEC_N As String = "W1050" & Chr(13)
     Dim i_AutoZero_TimeLimit As Integer
-    Dim i_AutoZero_TimeLimit_Min As Integer
-    Dim i_Autozero_TimeLimit_Max As Integer
     Dim i_AutoZeroAct As Integer
     Dim txt_AutoZeroAct As Integer
     Dim f_AutoZeroMin As Single
-    Dim f_AutoZeroMin_Min As Single
-    Dim f_AutoZeroMin_Max As Single
     Dim f_AutoZeroMax As Single
-    Dim f_AutoZeroMax_Min As Single
-    Dim f_AutoZeroMax_Max As Single
 
 
     ''' <summary>
@@ -1048,18 +788,10 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cD_CowSamplingRate As String = "50"
 
     Dim f_CowThreshold_In As Single
-    Dim f_CowThreshold_In_Min As Single
-    Dim f_CowThreshold_In_Max As Single
     Dim f_CowThreshold_Out As Single
-    Dim f_CowThreshold_Out_Min As Single
-    Dim f_CowThreshold_Out_Max As Single
     Dim f_CowSamplingRate As Single
-    Dim f_CowSamplingRate_Min As Single
-    Dim f_CowSamplingRate_Max As Single
 
     Dim f_CowModeStartsByReset As Single
-    Dim f_CowModeStartsByReset_Min As Single
-    Dim f_CowModeStartsByReset_Max As Single
 
     Dim txt_With_PC As Integer
     Dim i_With_PC As Integer
@@ -1075,31 +807,19 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Public Frequency_A_O_ms As Integer
     Dim NewResolution_Index As Integer
 
-    Dim Cur__Output_Status_String As String
-    Dim Prev_Output_Status_String As String
-    Dim Cur__Input_Status_String As String
-    Dim Prev_Input_Status_String As String
 
     Const cR_With_Optic_Sensor As String = "R1111" & Chr(13)
 
-    Dim Wgt_is_Hi_counter As Integer
-    Dim Wgt_is_Normal_counter As Integer
-    Dim Wgt_is_Lower_counter As Integer
     Dim Wgt_Lo_Limit As Single
     Dim Wgt_Hi_Limit As Single
     Const cStart_CW As String = "Start CW"
     Const cEnd_CW As String = "End CW"
-    Dim cDefaultValueBackColor As System.Drawing.Color
-    Dim G_Flag As Boolean
-    Dim P_Flag2 As Integer
     ''' <summary>
     ''' P_Flag_No is 0, so an unassigned P_Flag2 already counts as No.
     ''' </summary>
     Const P_Flag_No As Integer = 0
     Const P_Flag_P_Key As Integer = 1
     Const P_Flag_P_W As Integer = 2
-    Dim Flag_Last_Box_File_Does_Not_exist As Boolean
-    Dim N_Flag As Integer
     ''' <summary>
     ''' The N_Flag values start at 10. An unassigned N_Flag holds 0, which equals none of N_Flag_No,
     ''' N_Flag_N_Key or N_Flag_N_W.
@@ -1107,9 +827,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const N_Flag_No As Integer = 10
     Const N_Flag_N_Key As Integer = 11
     Const N_Flag_N_W As Integer = 12
-    Dim Board_isBuzy_by_another_Application As Boolean
     Dim PrevLbLNext_Text As String
-    Const csResume As String = "Resume"
     Const csSuspend As String = "Suspend"
     ''' <summary>
     ''' The busy, suspend and resume messages pair with csSuspend and csResume. The text tells the
@@ -1124,7 +842,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Chr(13) & "Be sure that the board is not busy by another application!"
 
 
-    Dim sOld_Value_flag As Boolean
     Dim Port_Stop_Flag As Boolean
     Dim Port_Cont_Flag As Boolean
     Dim LbLWork2_is_Visible_Start_time As Integer
@@ -1138,15 +855,11 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ''' </summary>
     Const cLess As Integer = 0
     Const cLess_and_EQ As Integer = 1
-    Dim DefaultParamFlag As Boolean
     Dim GrWim_Parameters_Flag As Boolean
 
     Dim oldtxtWeigh As String
-    Dim toolTip1 As System.Windows.Forms.ToolTip
-    Dim toolTip_Big As System.Windows.Forms.ToolTip
 
 
-    Dim A2D_WGT_Flag As Boolean
     Dim WGT_Flag As Boolean
     Dim Activated_form_End_Flag As Boolean
     Dim Overflow_Flag As Boolean
@@ -1155,15 +868,8 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const csOverflow As String = "Overflow"
     Const csUnderflow As String = "Underflow"
 
-    Dim FLAG_Save2Board_New_Corr_Factor As Boolean
 
-    Dim f_StaticWeightCalib As Single
-    Dim f_StaticWeightCalib_Min As Single
-    Dim f_StaticWeightCalib_Max As Single
-    Dim Flag_ClickStopStatistic As Boolean
     Dim dPBval As Single
-    Dim Save_all_parameters_Flag As Boolean
-    Dim Save_all_parameters_Flag2 As Boolean
 
     ''' <summary>
     ''' The board value (_BRD) and the PC value (_PC) are separate fields. Comparing them shows
@@ -1210,10 +916,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cW_IgnoreINOUT_Unit_N As String = "W850" & Chr(13)
     Const cD_IgnoreINOUT_Unit_N As String = "0"
     Dim iIgnoreINOUT_Unit_BRD As Integer
-    Dim iIgnoreINOUT_Unit_min As Integer
-    Dim iIgnoreINOUT_Unit_max As Integer
 
-    Dim iIgnoreINOUT_Unit As Integer
     Dim iIgnoreINOUT_Unit_PC As Integer
 
     Dim iIgnoreIN_Unit_BRD As Integer
@@ -1239,8 +942,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ''' </summary>
     Const cW4_MaximumLoad As String = "W4" & Chr(13)
     Const cD4_MaximumLoad As String = "150000" & Chr(13)
-    Dim fMaximumLoad_Max As Single
-    Dim fMaximumLoad_min As Single
 
 
     '822 = sensor max time
@@ -1253,8 +954,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWSensorMaxTime As String = "W822" & Chr(13)
     Const cDSensorMaxTime As String = "40000"
     Dim iSensorMaxTime As Integer
-    Dim iSensorMaxTime_Max As Integer
-    Dim iSensorMaxTime_min As Integer
 
     '1210 = Integration
     '---------------------
@@ -1262,8 +961,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWIntegration As String = "W1210" & Chr(13)
     Const cDIntegration As String = "1"
     Dim iIntegration As Integer
-    Dim iIntegration_Max As Integer
-    Dim iIntegration_min As Integer
 
 
     ' 821;
@@ -1272,8 +969,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWSensorMinTime As String = "W821" & Chr(13)
     Const cDSensorMinTime As String = "10"
     Dim iSensorMinTime As Integer
-    Dim iSensorMinTime_Max As Integer
-    Dim iSensorMinTime_min As Integer
     '806;
     '----
     Const cAMinTimeOnScale As Integer = 806
@@ -1283,8 +978,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWMinTimeOnScale As String = "W806" & Chr(13)
     Const cDMinTimeOnScale As String = "100"
     Dim fMinTimeOnScale As Single
-    Dim fMinTimeOnScale_Max As Single
-    Dim fMinTimeOnScale_min As Single
 
     '807;
     '------------
@@ -1296,16 +989,12 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ''' </summary>
     Const cDMaxTimeOnScale As String = "200"
     Dim fMaxTimeOnScale As Single
-    Dim fMaxTimeOnScale_Max As Single
-    Dim fMaxTimeOnScale_min As Single
     '809;
     '------------
     Const cANoiseCycle As Integer = 809
     Const cWNoiseCycle As String = "W809" & Chr(13)
     Const cDNoiseCycle As String = "0"
     Dim fNoiseCycle As Single
-    Dim fNoiseCycle_Max As Single
-    Dim fNoiseCycle_min As Single
 
     '812;
     '----
@@ -1317,8 +1006,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWMaxWeight As String = "W812" & Chr(13)
     Const cDMaxWeight As String = "1000"
     Dim fMaxWeight As Single
-    Dim fMaxWeight_Max As Single
-    Dim fMaxWeight_min As Single
 
     '824;
     '----
@@ -1326,8 +1013,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWSensorTimeout As String = "W824" & Chr(13)
     Const cDSensorTimeout As String = "80000"
     Dim fSensorTimeout As Single
-    Dim fSensorTimeout_Max As Single
-    Dim fSensorTimeout_min As Single
 
     '808;
     '----
@@ -1335,8 +1020,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWCorrectionFactor As String = "W808" & Chr(13)
     Const cDCorrectionFactor As String = "1.000"
     Dim fCorrectionFactor As Single
-    Dim fCorrectionFactor_Max As Single
-    Dim fCorrectionFactor_min As Single
 
     '823;
     '------------
@@ -1344,8 +1027,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWBufferSize As String = "W823" & Chr(13)
     Const cDBufferSize As String = "10"
     Dim fBufferSize As Single
-    Dim fBufferSize_Max As Single
-    Dim fBufferSize_min As Single
 
     '845;
     '------------
@@ -1353,13 +1034,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWGraphNoiseSize As String = "W845" & Chr(13)
     Const cDGraphNoiseSize As String = "2000"
     Dim fGraphNoiseSize As Single
-    ''' <summary>
-    ''' The same setting is held as both a Single and an Integer. Both copies need updating
-    ''' together.
-    ''' </summary>
-    Dim iGraphNoiseSize As Integer
-    Dim fGraphNoiseSize_Max As Single
-    Dim fGraphNoiseSize_min As Single
 
     '846;
     '------------
@@ -1370,17 +1044,12 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ''' Single and Integer copies of register 846, as with the graph noise size above.
     ''' </summary>
     Dim fZeroUponSensorIN As Single
-    Dim iZeroUponSensorIN As Integer
-    Dim fZeroUponSensorIN_Max As Single
-    Dim fZeroUponSensorIN_min As Single
     '825;
     '----
     Const cAVolumeItems As Integer = 825
     Const cWVolumeItems As String = "W825" & Chr(13)
     Const cDVolumeItems As String = "10"
     Dim fVolumeItems As Single
-    Dim fVolumeItems_Max As Single
-    Dim fVolumeItems_min As Single
 
     '829;
     '-------
@@ -1388,8 +1057,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWSensorEndDelay As String = "W829" & Chr(13)
     Const cDSensorEndDelay As String = "200"
     Dim fSensorEndDelay As Single
-    Dim fSensorEndDelay_Max As Single
-    Dim fSensorEndDelay_min As Single
 
     '831;
     '--------
@@ -1397,10 +1064,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWShow_Reliability_Estimate As String = "W831" & Chr(13)
     Const cDShow_Reliability_Estimate As String = "0"
     Dim iShow_Reliability_Estimate As Integer
-    Dim iShow_Reliability_Estimate_Max As Integer
-    Dim iShow_Reliability_Estimate_Min As Integer
 
-    Dim iShow_ReJecting As Integer
 
     '802;
     '----
@@ -1408,16 +1072,12 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWImpact_In As String = "W802" & Chr(13)
     Const cDImpact_In As String = "80"
     Dim fImpact_In As Single
-    Dim fImpact_In_Max As Single
-    Dim fImpact_In_min As Single
     '803;
     '-----
     Const cAINITbaseREADINGsize As Integer = 803
     Const cWINITbaseREADINGsize As String = "W803" & Chr(13)
     Const cDINITbaseREADINGsize As String = "3"
     Dim fINITbaseREADINGsize As Single
-    Dim fINITbaseREADINGsize_Max As Single
-    Dim fINITbaseREADINGsize_min As Single
 
     '804;
     '-------
@@ -1425,8 +1085,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWMAXoutOfRangeReadings As String = "W804" & Chr(13)
     Const cDMAXoutOfRangeReadings As String = "3"
     Dim fMAXoutOfRangeReadings As Single
-    Dim fMAXoutOfRangeReadings_Max As Single
-    Dim fMAXoutOfRangeReadings_min As Single
 
     '314;
     '----
@@ -1438,8 +1096,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ''' so 2.5 becomes 2 and 3.5 becomes 4.
     ''' </summary>
     Dim fMULTI_RAZFactor As Integer
-    Dim fMULTI_RAZFactor_Max As Integer
-    Dim fMULTI_RAZFactor_min As Integer
     Const csMulti_RAZF_txt2 As String = "Multi_RAZF.txt"
     '832;
     '-----
@@ -1447,8 +1103,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWExtra_Time As String = "W832" & Chr(13)
     Const cDExtra_Time As String = "25"
     Dim fExtra_Time As Single
-    Dim fExtra_Time_Max As Single
-    Dim fExtra_Time_min As Single
 
     '833;
     '----
@@ -1459,16 +1113,12 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWTBS As String = "W833" & Chr(13)
     Const cDTBS As String = "300"
     Dim fTBS As Single
-    Dim fTBS_Max As Single
-    Dim fTBS_min As Single
     '834;
     '-----
     Const cAMinTBS As Integer = 834
     Const cWMinTBS As String = "W834" & Chr(13)
     Const cDMinTBS As String = "80"
     Dim fMinTBS As Single
-    Dim fMinTBS_Max As Single
-    Dim fMinTBS_min As Single
 
     ' 835;
     '------------
@@ -1480,8 +1130,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWIgnoreOUT_time_ms As String = "W835" & Chr(13)
     Const cDIgnoreOUT_time_ms As String = "80"
     Dim fIgnoreOUT_time_ms As Single
-    Dim fIgnoreOUT_time_ms_Max As Single
-    Dim fIgnoreOUT_time_ms_min As Single
 
     '847;
     '-----
@@ -1489,8 +1137,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWMax_Gap_Time As String = "W847" & Chr(13)
     Const cDMax_Gap_Time As String = "0"
     Dim fMax_Gap_Time As Single
-    Dim fMax_Gap_Time_Max As Single
-    Dim fMax_Gap_Time_min As Single
 
     '811;
     '-----
@@ -1498,8 +1144,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWMinWeight As String = "W811" & Chr(13)
     Const cDMinWeight As String = "100"
     Dim fMinWeight As Single
-    Dim fMinWeight_Max As Single
-    Dim fMinWeight_min As Single
 
     '839 ; 
     '-----------
@@ -1510,8 +1154,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ''' </summary>
     Const cDDelayInRange As String = "1000"
     Dim fDelayInRange As Single
-    Dim fDelayInRange_Max As Single
-    Dim fDelayInRange_min As Single
 
     '840;
     '-----
@@ -1519,8 +1161,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWDurationInRange As String = "W840" & Chr(13)
     Const cDDurationInRange As String = "1000"
     Dim fDurationInRange As Single
-    Dim fDurationInRange_Max As Single
-    Dim fDurationInRange_min As Single
 
 
     '841;
@@ -1529,8 +1169,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWDelayOutOfRange As String = "W841" & Chr(13)
     Const cDDelayOutOfRange As String = "1000"
     Dim fDelayOutOfRange As Single
-    Dim fDelayOutOfRange_Max As Single
-    Dim fDelayOutOfRange_min As Single
 
     '842;
     '-----------
@@ -1538,28 +1176,12 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Const cWDurationOutOfRange As String = "W842" & Chr(13)
     Const cDDurationOutOfRange As String = "1000"
     Dim fDurationOutOfRange As Single
-    Dim fDurationOutOfRange_Max As Single
-    Dim fDurationOutOfRange_min As Single
 
-    Private components As System.ComponentModel.IContainer
-    Dim ManualZerobackColorON As System.Drawing.Color
-    Dim ManualZerobackColorOFF As System.Drawing.Color
 
-    Dim ic As Long
-    Dim ispMaxSplitSize As Integer
     Dim L_Len47 As Integer
     Dim L_Len62 As Integer
-    Dim fArrWgt() As Single
 
-    Dim sToolTipIgnoreIn_ms As String
-    Dim sToolTipIgnoreIn_PRC As String
-    Dim sToolTipIgnoreOUT_ms As String
-    Dim sToolTipIgnoreOUT_PRC As String
 
-    Dim giBox1_SensorOUT_OnR_Index As Integer
-    Dim giBox1_SensorOUT_OnL_Index As Integer
-    Dim giBox1_ExtraEndPlus_Index As Integer
-    Dim giBox1_ExtraEndMinus_Index As Integer
 
     Dim iDynCounter As Integer
     Dim fStaticWgt As Single
@@ -1570,15 +1192,5 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 
     Dim iOperateCounter As Integer
     Dim i As Integer
-    Dim iLoop_L_SuccessCounter As Integer
 
-    Dim fWgt_result As Single
-    Dim fWgt_current As Single
-    Dim fWgt_prev As Single
-    Dim fWgt_New_SetPoint As Single
-    Dim iWgt_SetPoint_Index As Integer
-    Dim iOuputResult As Integer
-    Dim iErr_Code As Integer
-    Dim iFailCounter As Integer
-    Dim fFailFalue As Single
 End Class

@@ -3,7 +3,7 @@ Option Explicit On
 Imports System.io 
 Imports System.Math
 
-Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
+Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 	Inherits System.Windows.Forms.Form
 	
 	
@@ -339,7 +339,7 @@ NewPath:
 	Private Function GetLCIC_Driver_Type() As String
 		Const csDRIVER_FOLDER_NAME As String = "\System32\Drivers\"
 		Dim p_WorkingDir_Name As String
-		Dim iDirBufSize As Integer
+		Dim iDirBufSize As Integer = 255
 		Dim t_POS_X As Integer
 		Dim slldrive_Driver_File As String
 		Dim sVirtCom_Driver_File As String
@@ -349,7 +349,7 @@ NewPath:
 			' If an exception is caught below, the function returns Nothing, which falls into Case
 			' Else in the caller.
 			For t_POS_X = 1 To 255 ' Init Empty variable "p_Working_Dir_Name" buffer for GlobalConsts.GetWindowsDirectory function
-				p_WorkingDir_Name = p_WorkingDir_Name & CStr(0)
+				p_WorkingDir_Name = p_WorkingDir_Name & Chr(0)
 			Next 
 
             GlobalConsts.GetWindowsDirectory(p_WorkingDir_Name, iDirBufSize)

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports System.Threading
 
-Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
+Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Inherits System.Windows.Forms.Form
 
 #Region "Old Functions"
@@ -666,7 +666,7 @@ Try_Again:
                         ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
 
-        FrmLCIC_Closing(e)
+        FrmELRELIO_Closing(e)
 
     End Sub
 

@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On 
-Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
+Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 	Inherits System.Windows.Forms.Form
 	Private Sub Read_Common_Parameters()
         Dim sThisDate As String

@@ -6,7 +6,7 @@ Imports NineRays.Win.Widgets
 Imports System.IO
 Imports System.Runtime.InteropServices
 
-Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
+Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
@@ -226,7 +226,7 @@ Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
 
         ' Asks only when some items were counted.
         If (Me.LbLCounterStatistiics.Text.Trim <> "0") Then
-            sqResult = MessageBox.Show("Do you want to save into board the New Correction Factor?", "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Question, ciFilter_Max)
+            sqResult = MessageBox.Show("Do you want to save into board the New Correction Factor?", "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Question, CType(ciFilter_Max, MessageBoxDefaultButton))
             If (sqResult = System.Windows.Forms.DialogResult.Yes) Then
                 ' Only sets the flag here. The actual save to the board happens elsewhere.
                 FLAG_Save2Board_New_Corr_Factor = True
@@ -244,7 +244,7 @@ Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
         sClear = sClear + "The logging procedure first clears the Last History." + vbLf + vbCr
         sClear = sClear + "Are you sure you want the logging?" + vbLf + vbCr
         sClear = sClear + vbLf + vbCr
-        sqResult = MessageBox.Show(sClear, "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Question, ciFilter_Max)
+        sqResult = MessageBox.Show(sClear, "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Question, CType(ciFilter_Max, MessageBoxDefaultButton))
         If (sqResult = System.Windows.Forms.DialogResult.Yes) Then
             Return True
         Else
@@ -254,7 +254,7 @@ Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
     Private Function Are_you_sure_ToClear(ByVal sClearString As String) As Boolean
         Dim sqResult As DialogResult
 
-        sqResult = MessageBox.Show("Are you sure you want to clear " + sClearString, "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Question, ciFilter_Max)
+        sqResult = MessageBox.Show("Are you sure you want to clear " + sClearString, "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Question, CType(ciFilter_Max, MessageBoxDefaultButton))
         If (sqResult = System.Windows.Forms.DialogResult.Yes) Then
             Return True
         Else
@@ -381,7 +381,7 @@ Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
         Dim sOldLastPath As String
         Dim localDir As String = System.IO.Directory.GetCurrentDirectory()
 
-        LastPath = localDir + cLCIC_Readings
+        LastPath = localDir + cELRELIO_Readings
         ' Kept so that Cancel can restore the previous path and name.
         sOldLastPath = LastPath
         sOld_AutoFileName = AutoFileName
@@ -561,7 +561,7 @@ Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
             Case sdrSender.DelayInRange, sdrSender.DelayOutOfRange, sdrSender.DurationInRange, sdrSender.DurationOutOfRange
                 frmKeyBoard.Top = 160
                 frmKeyBoard.Left = 0
-            Case sdrSender.Log_File_Name
+            Case sdrSender.LogFileName
                 frmKeyBoard.Top = Me.Top + Me.Height - frmKeyBoard.Height
                 frmKeyBoard.Left = Me.Left + Me.Width - frmKeyBoard.Width
 

@@ -10,7 +10,7 @@ Imports System.IO
 Imports System.Drawing
 Imports System.ComponentModel.Container
 Imports NineRays.Win.Widgets
-Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
+Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Inherits System.Windows.Forms.Form
 
     '

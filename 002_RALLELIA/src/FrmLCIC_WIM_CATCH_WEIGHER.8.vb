@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Math
-Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
+Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 	Inherits System.Windows.Forms.Form
 
     Public Sub Do_Buffers_Array()

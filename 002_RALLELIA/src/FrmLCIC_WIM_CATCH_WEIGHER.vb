@@ -15,7 +15,7 @@ Imports System.Security.Cryptography
 Imports System.Convert
 
 
-Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
+Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Inherits System.Windows.Forms.Form
 
 #Region " Windows Form Designer generated code "
@@ -161,7 +161,7 @@ Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
     ''' </summary>
     Dim f_AutoZero_TimeLimit_Min As Single = fZERO
     Dim f_Autozero_TimeLimit_Max As Single = 10000.0
-    Dim fMaximumLoad As Single = 100000
+    Public fMaximumLoad As Single = 100000
     Dim fMaximumLoad_Max As Single = 150000.0
     Dim fMaximumLoad_min As Single = 1.0
 
@@ -619,13 +619,13 @@ Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
     Public m_IsLCICFound As Boolean = False  'IsFound
 
 
-    Dim cMaxNumberOfPorts As Integer = 255
-    Dim RealMaxNumberOfPorts As Integer = 255
+    Public cMaxNumberOfPorts As Integer = 255
+    Public RealMaxNumberOfPorts As Integer = 255
 
     ''' <summary>
     ''' ciFilter_Max entries, indices 0 to ciFilter_Max - 1.
     ''' </summary>
-    Dim Serial_Number(ciFilter_Max - 1) As String
+    Public Serial_Number(ciFilter_Max - 1) As String
     Dim PortType As String = "COM"
     Dim CommunicationStatus As Boolean = False
     Dim NotNumberCounter As Integer = 0
@@ -641,7 +641,7 @@ Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
 
 #Region " Variables : FiLL_INPUTS_GROUP "
     Dim i_FiLL_by As Integer = 0
-    Dim i_FiLL_by_Start As Integer = 0
+    Public i_FiLL_by_Start As Integer = 0
 
     Dim i_Option1 As Integer = 0
     Dim i_Option1_Start As Integer = 0
@@ -710,9 +710,9 @@ Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
 
     Dim Flag_CreateLogFile_Name As Boolean = False
 
-    Dim Flag_UserClosesApplication As Boolean = False
-    Dim Flag_UserClosesApplLogUnsaved As Boolean = False
-    Dim Flag_CreateLogFile As Boolean = False
+    Public Flag_UserClosesApplication As Boolean = False
+    Public Flag_UserClosesApplLogUnsaved As Boolean = False
+    Public Flag_CreateLogFile As Boolean = False
 
     Dim sPL_MN As String = " "
 

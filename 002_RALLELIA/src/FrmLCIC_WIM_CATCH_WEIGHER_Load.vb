@@ -11,9 +11,9 @@ Imports DWORD = System.Int64
 
 Imports RALLELIA.GlobalConsts
 
-Imports RALLELIA.FrmLCIC_WIM_CATCH_WEIGHER
+Imports RALLELIA.FrmELRELIO_WIM_CATCH_WEIGHER
 
-Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
+Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Inherits System.Windows.Forms.Form
 
     Private Sub If_fParam_is_New_Then_Save_to_Board_OLd(ByVal txtBox As System.Windows.Forms.TextBox, ByVal fOld_param As Single, ByVal W_Command As String)
@@ -33,7 +33,7 @@ Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
         End If
     End Sub
 
-    Public Sub If_fParam_is_New_Then_Save_to_Board(ByVal txtBox As System.Windows.Forms.TextBox, ByVal fOld_param As Single, ByVal W_Command As String, ByVal pbProgressBAR As ProgressBar)
+    Public Sub If_fParam_is_New_Then_Save_to_Board(ByVal txtBox As System.Windows.Forms.TextBox, ByVal fOld_param As Single, ByVal W_Command As String, ByVal pbProgressBAR As System.Windows.Forms.ProgressBar)
         'If is changed value to write new value
 
         Dim fNew_param, fOld_param2 As Single
@@ -54,7 +54,7 @@ Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
                 txtBox.BackColor = System.Drawing.Color.Green  '20090511
                 ' The value is sent with four decimals and a CR, e.g. command "X" and 1.5 become
                 ' "X1.5000" + vbCr.
-                Write_LCIC_WIM4(W_Command + fNew_param.ToString("0.0000") + vbCr, LBLWork, "0", input_stream)
+                Write_ELRELIO_WIM4(W_Command + fNew_param.ToString("0.0000") + vbCr, LBLWork, "0", input_stream)
                 ' The read-after-save slot comes from the characters after the first one, up to
                 ' the CR. The CR is inside the substring, but the integer parse accepts trailing
                 ' whitespace, so "A12" + vbCr gives 12. Without a CR after position 1, slot 0 is

@@ -1,6 +1,6 @@
 Imports System.Threading
 
-Partial Public Class FrmLCIC_WIM_CATCH_WEIGHER
+Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     Inherits System.Windows.Forms.Form
 
 
@@ -823,7 +823,7 @@ NextTime:
                 iLoc = CInt(sRS485_addr)
                 ' When the new address does not respond, the previously selected item is disabled
                 ' and checked again so the menu still shows the active board.
-                If ActivateNewAddress_New(iLoc) = 0 Then
+                If ActivateNewAddress_New(iLoc) < 0 Then
 
                     sFirstRS485Address = sRS485_addr
                     MessageBox.Show("No response from address " & sFirstRS485Address & vbLf & vbCr _
