@@ -4,7 +4,7 @@
 #   ./run.sh --board-only <dir> [items-file]  only the pty pair, board stand-in, registry entry and
 #                                             Hisgraph.exe in <dir>; prints <dir>/board.env and returns
 #   ./run.sh --stop <dir>                     stops what --board-only started in <dir>
-#   ./run.sh --test                           builds everything and runs all tests (under xvfb-run)
+#   ./run.sh --test [dotnet test options]     builds everything and runs all tests (under xvfb-run)
 # The program's port is COM$PORT (default 3) in its working folder, named in LastPort.txt there.
 # Items file format: top of stubs/board/Program.vb. BOARD_TRACE=1 logs the board's traffic (board.log).
 set -euo pipefail
@@ -68,7 +68,11 @@ stop_board() {
 }
 
 # Runs "$@" on the display, or on a new Xvfb one with a window manager (forms get Activated only under one).
+# The forms' "Microsoft Sans Serif" is mapped to a font of the same metrics (DejaVu is too tall for the labels).
 on_display() {
+    mkdir -p "$root/rundir"
+    printf '<?xml version="1.0"?>\n<fontconfig><include>/etc/fonts/fonts.conf</include><alias binding="same"><family>Microsoft Sans Serif</family><prefer><family>Nimbus Sans</family></prefer></alias></fontconfig>\n' >"$root/rundir/fonts.conf"
+    export FONTCONFIG_FILE=$root/rundir/fonts.conf
     if [ -n "${DISPLAY:-}" ]; then "$@"; else xvfb-run -a -s "-screen 0 1280x1024x24" bash -c 'openbox >/dev/null 2>&1 & "$@"' _ "$@"; fi
 }
 
@@ -85,7 +89,10 @@ case "${1:-}" in
 --test)
     build_stubs
     dotnet build "$root/All.slnx" -nologo -v q
-    on_display dotnet test "$root/All.slnx"
+    # The tests run the programs in-process against the stand-in (tests/Shared/BoardHarness.vb).
+    export MONO_IOMAP=all MONO_REGISTRY_PATH=$root/rundir/test-registry LD_PRELOAD=$native/ptyfix.so \
+        LD_LIBRARY_PATH="$native${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
+    on_display dotnet test "$root/All.slnx" "${@:2}"
     ;;
 MELRINIA | RALLELIA)
     proj=$(ls "$root"/00?_"$1"/src/"$1".vbproj)

@@ -461,10 +461,7 @@ Partial Public Class A2d_Weight
         End_File_Data(iC + 3) = "Effective Rate: " & sRate & " (ms)"                         ' (2)
         End_File_Data(iC + 4) = "Scanned: "                                                 ' (3)
         Dim sB As String = ""
-        ' A card version shorter than 15 characters is written as empty.
-        If sCard_version.Length >= 15 Then
-            sB = sCard_version.Substring(0, 15)
-        End If
+        sB = Strings.Left(sCard_version, 15)
         End_File_Data(iC + 5) = "Versions: LCIC-WIM-FILTERS-SIMULATOR-V1.02/Card: " & sB      ' (4)
         End_File_Data(iC + 6) = "Port: " & LbLShortPortName.Text                            ' (5)
 
@@ -716,11 +713,11 @@ Partial Public Class A2d_Weight
     End Function
 
     Public Sub do_A2D_WGT_without_Board()
-        ' Repeats the send until Flag_do_A2D_WGT_without_Board is set. DoEvents lets the handlers
+        ' Repeats the send until Flag_do_A2D_WGT_without_Board is set or Step 2 asks to save its filters. DoEvents lets the handlers
         ' run that may set it.
         While True
             Send_Filters_To_textBoxes_AND_Save_to_board()
-            If Flag_do_A2D_WGT_without_Board Then
+            If Flag_do_A2D_WGT_without_Board Or GlobalConsts.Flag_Filters_to_Board Then
                 Exit While
             End If
             If LblWelcome.Visible Then

@@ -318,7 +318,7 @@ SSS0:
             Case 3
                 Try
                     m_CommPort.Close()
-                    m_CommPort.Open(m_ELRELIOPort, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, iPortBufferSize)
+                    m_CommPort.Open(m_LCICPort, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, iPortBufferSize)
 
                     Board_isBuzy_by_another_Application = False
                     bCommunicationWithTheBoardIs_suspended = False

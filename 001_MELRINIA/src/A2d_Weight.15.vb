@@ -78,47 +78,123 @@ End Class
 
 Partial Public Class A2d_Weight
     ' Fast Mode capture: "F" starts the board's stream of readings, each CR-ended, which fills rd() until
-    ' the auto-stop time or Stop; "x" ends it and the board answers the capture time after "ms=".
+    ' the auto-stop time or Stop; "x" ends it and the board answers the rest and the capture time after "xms=".
     Private Sub ContinueReading()
-        Dim n As Integer, s As String, t0 As Integer = Environment.TickCount
+        Dim s As String = "", t0 As Integer = Environment.TickCount, iMs As Integer
         High_Speed_Mode_Flag = True
         StartDateTime = Now
         CurIndex = 0
-        m_CommPort.WriteCOM("F")
-        Do While Start_Flag AndAlso Environment.TickCount - t0 < AutoStop_Time
-            Application.DoEvents()
-            Try
-                n = m_CommPort.ReadCOM(4096)
-            Catch ex As Exception
-                If ex.Message <> "Read Error: Timeout error" Then Throw
-                n = 0
-            End Try
-            If n > 0 Then
-                If CurIndex > rd.Length - 1 Then ReDim Preserve rd(CInt(2 * rd.Length))
-                rd(CInt(CurIndex)) = m_CommPort.InputStreamString.Substring(0, n)
-                CurIndex += 1
-            End If
-        Loop
-        Continuation_ms = Environment.TickCount - t0
-        EndDateTime = Now
-        m_CommPort.WriteCOM("x")
-        s = ""
-        Delay(50)
         Try
-            n = m_CommPort.ReadCOM(4096)
-            s = m_CommPort.InputStreamString.Substring(0, n)
-        Catch ex As Exception
+            m_CommPort.WriteCOM("F")
+            Do While Start_Flag AndAlso Environment.TickCount - t0 < AutoStop_Time
+                Application.DoEvents()
+                Add_rd(Read_Piece())
+            Loop
+            Continuation_ms = Environment.TickCount - t0
+            EndDateTime = Now
+            t0 = Environment.TickCount
+            m_CommPort.WriteCOM("x")
+            Do
+                s &= Read_Piece()
+                iMs = s.IndexOf("xms=")
+            Loop Until (iMs >= 0 AndAlso s.IndexOf(vbCr, iMs) > 0) OrElse Environment.TickCount - t0 > 2000
+            Add_rd(If(iMs < 0, s, s.Substring(0, iMs)))
+            giCard_Timer_value_ms = If(iMs < 0, Continuation_ms, CInt(Val(s.Substring(iMs + 4))))
+            LastIndex = CurIndex - 1
+            If LastIndex < 0 Then Throw New ApplicationException("No readings")
+        Finally
+            Start_Flag = False
+            High_Speed_Mode_Flag = False
+            Do_En_Dis_Btn_Txt_High_Speed_Mode(False)
         End Try
-        Dim iMs As Integer = s.IndexOf("xms=")
-        If iMs >= 0 Then
-            If iMs > 0 Then rd(CInt(CurIndex)) = s.Substring(0, iMs) : CurIndex += 1
-            giCard_Timer_value_ms = CInt(Val(s.Substring(iMs + 4)))
-        End If
-        LastIndex = CurIndex - 1
-        Start_Flag = False
     End Sub
 
-    ' Reads the last capture back from the board into the raw-data file that Step 2 reads.
+    Private Sub Add_rd(ByVal s As String)
+        If s = "" Then Exit Sub
+        If CurIndex > rd.Length - 1 Then ReDim Preserve rd(CInt(2 * rd.Length))
+        rd(CInt(CurIndex)) = s
+        CurIndex += 1
+    End Sub
+
+    ' What the board sent within the port's read time ("" if nothing).
+    Private Function Read_Piece() As String
+        Dim n As Integer
+        Try
+            n = m_CommPort.ReadCOM(iPortBufferSize)
+        Catch ex As Exception
+            If ex.Message <> "Read Error: Timeout error" Then Throw
+            Return ""
+        End Try
+        Return m_CommPort.InputStreamString.Substring(0, n)
+    End Function
+
+    ' Reads the last capture back from the board into the raw-data file that Step 2 reads: "K" gives
+    ' its line count, "D" its lines (portions of the block size, register 919 ms after each line) and
+    ' then "Dms=<capture ms>". Stop aborts the read ("x" stops the board).
     Private Sub Read_Sim_data_from_Board()
+        Dim sb As New Text.StringBuilder, s As String, iMs As Integer = -1, k As Integer, f As Integer, i As Integer
+        Dim t As Integer = Environment.TickCount
+        Flag_To_Abort_read_Array = False
+        i = Get_Retry_status()
+        If i <= 0 Then
+            If i < 0 Then LbLErrorMessage.Text = "Unable to communicate with LCIC"
+            Exit Sub
+        End If
+        toolTip1.SetToolTip(btnStop, csTip_btnStop_Abort)
+        Do_Enabled_BTN(btnStop, True)
+        LbLErrorMessage.Text = "Wait please..."
+        ProgressBar0.Maximum = iMax_Index
+        ProgressBar0.Value = 0
+        ProgressBar0.Visible = True
+        Try
+            m_CommPort.WriteCOM("D")
+            Do
+                Application.DoEvents()
+                If Flag_To_Abort_read_Array Then Exit Do
+                s = Read_Piece()
+                If s <> "" Then
+                    t = Environment.TickCount
+                    sb.Append(s)
+                    k += s.Length - s.Replace(vbCr, "").Length
+                    ProgressBar0.Value = k
+                    iMs = sb.ToString().IndexOf("Dms=", Math.Max(0, sb.Length - s.Length - 4))
+                ElseIf Environment.TickCount - t > 1000 + fDelayAfterLine * Math.Max(1, BlockSize_SIM) Then
+                    Exit Do
+                End If
+            Loop Until iMs >= 0 AndAlso sb.ToString().IndexOf(vbCr, iMs) > 0
+            If Flag_To_Abort_read_Array Then
+                m_CommPort.WriteCOM("x")
+                Delay(200)
+                m_CommPort.ClearInputBuffer()
+                LbLErrorMessage.Text = csMsg_Process_was_aborted
+                Flag_Process_was_Aborted = True
+            ElseIf iMs < 0 Then
+                LbLErrorMessage.Text = "Unable to communicate with LCIC"
+            Else
+                Dim v As New List(Of String)
+                For Each s In sb.ToString(0, iMs).Split(CChar(vbCr))
+                    If IsNumeric2(s) Then v.Add(s)
+                Next
+                Init_Caption_File_Data(Get_Date_Time_string(StartDateTime), Get_Date_Time_string(If(EndDateTime = Nothing, Now, EndDateTime)))
+                Init_End_File_Data(CSng(Val(sb.ToString(iMs + 4, sb.Length - iMs - 4))) / Math.Max(1, v.Count), v.Count)
+                f = FreeFile()
+                FileOpen(f, Last_RAW_File_data, OpenMode.Output)
+                For i = 0 To iCmax : PrintLine(f, Caption_File_Data(i)) : Next
+                For i = 0 To v.Count - 1
+                    PrintLine(f, i & " " & Get_WeightInReosolutionFormat(Resolution_Factor * CSng(v(i)), CByte(NewResolution_Index)))
+                Next
+                PrintLine(f, "-1, -1")
+                For i = 0 To iEmax : PrintLine(f, End_File_Data(i)) : Next
+                FileClose(f)
+                LbLErrorMessage.Text = ""
+            End If
+        Catch ex As Exception
+            If f > 0 Then FileClose(f)
+            LbLErrorMessage.Text = "Unable to communicate with LCIC"
+            Add_to_ErrorLogFileName("Read_Sim_data_from_Board: " & ex.Message)
+        End Try
+        ProgressBar0.Visible = False
+        Do_Enabled_BTN(btnStop, False)
+        Timer1.Enabled = True
     End Sub
 End Class

@@ -422,9 +422,8 @@ Line_114:
                             GoTo Line_238
                         End If
                     End If
-                    ' fDelta is the previous kept reading, so index N carries reading N-1. The
-                    ' first reading was written above as index 1.
-                    cValue = Get_WeightInReosolutionFormat(fDelta, CByte(NewResolution_Index))
+                    ' The first reading was written above as index 1; this one is reading N.
+                    cValue = Get_WeightInReosolutionFormat(fValue, CByte(NewResolution_Index))
                     PrintLine(CInt(fil_out), CStr(Readings3) & " " & cValue)
                     Counter_tmp = Counter_tmp + 1
                     Flag_Set_FAST_Mode_Array = True
@@ -584,8 +583,7 @@ Line_238:
             End If
 
             cTmp2 = CStr(iCard_version_EX)
-            ' sCard_version must have at least 14 characters or Substring throws.
-            cTmp2 = sCard_version.Substring(0, 14)
+            cTmp2 = Strings.Left(sCard_version, 15)
 
             ' Pads the unit to 7 columns based on the combo box text, e.g. "kg" gives 5 spaces. A
             ' combo text over 7 characters makes the count negative and the String constructor

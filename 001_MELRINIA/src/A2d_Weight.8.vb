@@ -515,7 +515,6 @@ Partial Public Class A2d_Weight
             A2D_WGT_Flag2 = False
             Try
                 m_CommPort.Close()
-                End_Application()
                 A2D_WGT_Flag2 = True
                 LbLErrorMessage.Text = Perhaps_card_was_reset
                 LbLErrorMessage.Visible = True

@@ -129,7 +129,10 @@ Public Class COMport_DirectUSB
     End Property
 
     Public Sub ClearInputBuffer()
-        If sp IsNot Nothing AndAlso sp.IsOpen Then sp.DiscardInBuffer()
+        Try
+            If sp IsNot Nothing AndAlso sp.IsOpen Then sp.DiscardInBuffer()
+        Catch
+        End Try
     End Sub
 
     ' FTDI D2XX device list: no D2XX driver exists here, so there are no USB devices.

@@ -310,19 +310,19 @@ Public Class FrmFind_Best_Filters
                                     End If
 
                                     ' Turns the resolution into a number format. Values above 1
-                                    ' give "0" (whole numbers). From above 0 up to 1, every "1"
+                                    ' give "0" (whole numbers). From above 0 up to 1, every digit 1-9
                                     ' becomes "0": "0.01" gives "0.00" (two decimals) and "1"
                                     ' gives "0". Zero or negative values are only logged.
                                     If sFile.IndexOf("Resolution_factor:") >= 0 Then
                                         sWeight_Format = Get_fValue_After_Colonel(sFile)
-                                        Resolution_From_Raw_data = CSng(sWeight_Format)
+                                        Resolution_From_Raw_data = Val(sWeight_Format)
                                         If sWeight_Format <> "" Then
                                             If IsNumeric(sWeight_Format) Then
                                                 If CSng(sWeight_Format) > 1 Then
                                                     sWeight_Format = "0"
                                                 Else
                                                     If CSng(sWeight_Format) > 0 Then
-                                                        sWeight_Format = sWeight_Format.Replace("1", "0")
+                                                        sWeight_Format = System.Text.RegularExpressions.Regex.Replace(sWeight_Format, "[1-9]", "0")
                                                     Else
                                                         GlobalConsts.Add_to_ErrorLogFileName(csSub & "(4)")
                                                     End If
@@ -450,7 +450,7 @@ Public Class FrmFind_Best_Filters
 
                     iTimeIntervals = 3
                     x_mid_Half_int = 0.018867924528301886792452830188679
-                    sReadFirstFile = GlobalConsts.End_File_Data(3)
+                    sReadFirstFile = GlobalConsts.End_File_Data(2)
                     sAfterColonel = ""
                     part1 = sReadFirstFile.IndexOf(":")
                     If part1 >= 0 Then
@@ -461,7 +461,7 @@ Public Class FrmFind_Best_Filters
                         iTimeIntervals = Convert.ToSingle(sReadFirstFile)
                     End If
 
-                    sNumberOfReadings = GlobalConsts.End_File_Data(10).Substring(9) '"Samples: 2519"
+                    sNumberOfReadings = GlobalConsts.End_File_Data(9).Substring(9) '"Samples: 2519"
                     iNumberOfReadings = 200
                     If IsNumeric(sNumberOfReadings) Then
                         iNumberOfReadings = CInt(sNumberOfReadings)
@@ -1631,6 +1631,7 @@ Public Class FrmFind_Best_Filters
         Select Case result
             Case DialogResult.OK, DialogResult.Yes 'Do not wait... continue
             Case DialogResult.No 'Show Open and then exit
+                If Frm_ReduceThreshold Is Nothing Then Frm_ReduceThreshold = New FrmReduceThreshold
                 Frm_ReduceThreshold.txtTimeThreshold.Text = Master_M_Form.txtTimeThreshold.Text
                 Frm_ReduceThreshold.fTimeThreshold_Max = CSng(Master_M_Form.txtTimeThreshold.Text)
                 Frm_ReduceThreshold.LbLUnit_TimeThreshold.Text = Master_M_Form.LbLUnit_TimeThreshold.Text

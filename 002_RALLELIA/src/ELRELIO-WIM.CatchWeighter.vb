@@ -333,13 +333,14 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 
     ''' <summary>
     ''' Passes when the Hi value exceeds the Lo value, and on equality only when L_E is 1.
-    ''' Convert.ToSingle uses the current culture and throws on non-numeric text.
+    ''' Non-numeric text fails with "Invalid Data" and leaves the pair editable.
     ''' </summary>
     Private Function ValidationTest(ByVal txtHiContr As Control, ByVal txtLoContr As Control, ByVal LbLHiContr_Text As String, ByVal LblLoContr_Text As String, ByVal L_E As Integer) As Boolean
         Dim FloatLo As Single
         Dim FloatHi As Single
         Dim text4Rejection As String
 
+        If Not (IsNumeric2(txtLoContr.Text) And IsNumeric2(txtHiContr.Text)) Then txtHiContr.Enabled = True : txtLoContr.Enabled = True : lblErrMessage.Text = "Invalid Data" : lblErrMessage.Visible = True : Return False
         FloatLo = Convert.ToSingle(txtLoContr.Text)
         FloatHi = Convert.ToSingle(txtHiContr.Text)
 
@@ -744,7 +745,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         Cur__Output_Status_String = Read_I_O_Status("O")
 
 
-        If Cur__Output_Status_String.Length >= 4 Then
+        If Len(Cur__Output_Status_String) >= 4 Then
             Do_CAW_Outputs(Cur__Output_Status_String)
         End If
 
@@ -753,7 +754,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         Prev_Input_Status_String = Cur__Input_Status_String
         Cur__Input_Status_String = Read_I_O_Status("I")
 
-        If Cur__Input_Status_String.Length >= 4 Then
+        If Len(Cur__Input_Status_String) >= 4 Then
             Do_CAW_Inputs(Cur__Input_Status_String)
         End If
 

@@ -338,7 +338,7 @@ try_W_again:
     End Sub
     ''' <summary>
     ''' After iLimitStaticWeightTime ms the average is shown, for example a sum of 30.0 over 6
-    ''' samples gives 5.000. Before that, each call adds fCurStaticWeight again.
+    ''' samples gives 5.000. Before that, each call adds the latest reading.
     ''' </summary>
     Public Sub Do_StaticWeight()
         If (GlobalConsts.GetTickCount - iStartStaticWeightTime) > iLimitStaticWeightTime Then
@@ -349,7 +349,7 @@ try_W_again:
             ' and no longer add samples.
             iStartStaticWeightTime = 1
         Else
-            fSumStaticWeight = fSumStaticWeight + fCurStaticWeight : iCounterSumStaticWeight += 1
+            fCurStaticWeight = gfWgt_current : fSumStaticWeight = fSumStaticWeight + fCurStaticWeight : iCounterSumStaticWeight += 1
         End If
     End Sub
 

@@ -92,7 +92,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
             Case sdrSender.MULTI_RAZFactor
                 txtMULTI_RAZFactor.BackColor = StartSP_BackColor
             Case sdrSender.StaticWeightCalib
-                txtStaticWeight.BackColor = StartSP_BackColor
+                txtStaticWeightCalib.BackColor = StartSP_BackColor
             Case sdrSender.VolumeItems
                 txtVolumeItems.BackColor = StartSP_BackColor
             Case sdrSender.Filter1
@@ -155,11 +155,11 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
             Case sdrSender.BufferSize
                 txtBufferSize.BackColor = StartSP_BackColor
             Case sdrSender.SensorSensitivity
-                txtBufferSize.BackColor = StartSP_BackColor
+                TxtSensorEndDelay.BackColor = StartSP_BackColor
             Case sdrSender.GraphNoiseSize
-                txtBufferSize.BackColor = StartSP_BackColor
+                txtGraphNoiseSize.BackColor = StartSP_BackColor
             Case sdrSender.MEST
-                txtBufferSize.BackColor = StartSP_BackColor
+                txtZeroUponSensorIN.BackColor = StartSP_BackColor
         End Select
     End Sub
 
@@ -289,7 +289,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         PrintLine(fid, sPar)
         FileClose(fid)
     End Sub
-    Private Sub ChkVirtualKeyBoard_CheckStateChanged(sender As Object, e As EventArgs)
+    Private Sub ChkVirtualKeyBoard_CheckStateChanged(sender As Object, e As EventArgs) Handles ChkVirtualKeyBoard.CheckStateChanged
         ' Every state change rewrites the file, so the file always matches the box.
         Save_User_Keyboard_Selection()
     End Sub
@@ -303,13 +303,13 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         Dim sECB As String = "", sECB1 As String = ""
 
 
-        sdrSenderName(sdrSender.ImpactTimeIn) = GrScaleTiming.Text & " / " & LbLMinTimeOnScale.Text 'ImpactTimeIn
+        sdrSenderName(sdrSender.MinTimeOnScale) = GrScaleTiming.Text & " / " & LbLMinTimeOnScale.Text 'MinTimeOnScale
         sdrSenderName(sdrSender.MaxTimeOnScale) = GrScaleTiming.Text & " / " & LbLMaxTimeOnScale.Text 'MaxTimeOnScale
         sdrSenderName(sdrSender.SensorMaxTime) = GrScaleTiming.Text & " / " & LbLSensorMaxTime.Text 'SensorMaxTime
         sdrSenderName(sdrSender.SensorMinTime) = GrScaleTiming.Text & " / " & LbLSensorMinTime.Text 'SensorMinTime
 
         sdrSenderName(sdrSender.SensorTimeout) = GrScaleTiming.Text & " / " & LbLSensorTimeout.Text 'SensorTimeout
-        sdrSenderName(sdrSender.ImpactTimeOut) = GrScaleTiming.Text & " / " & LbLIgnoreIN_time.Text 'ImpactTimeOut
+        sdrSenderName(sdrSender.ImpactTimeIn) = GrScaleTiming.Text & " / " & LbLIgnoreIN_time.Text 'ImpactTimeIn
         sdrSenderName(sdrSender.IgnoreOUT_time_ms) = GrScaleTiming.Text & " / " & LbLIgnoreOUT_time_ms.Text 'IgnoreOUT_time_ms
         sdrSenderName(sdrSender.Max_Gap_Time) = GrScaleTiming.Text & " / " & LbLMax_Gap_Time.Text '"Max Gap Time"
 

@@ -363,6 +363,8 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         If Flag_Frm_ErrorDescription_OPEN = False Then
             Frm_ErrorDescription = New FrmErrorDescription
             Frm_ErrorDescription.Show()
+            ' The texts are read below; they are built here too, as Activated may come later.
+            Frm_ErrorDescription.Init_500ErrorArray()
             Flag_Frm_ErrorDescription_OPEN = True
 
         Else
@@ -532,7 +534,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         LbLBetweenSensorsTime.Text = 0
         LbLOn_scale_Time.Text = 0
         LbLMark1.Text = 0
-        LbLMark1.Text = 0
+        LbLMark2.Text = 0
         iLastTimingIndex = 0
 
 

@@ -70,6 +70,8 @@ Get_Timing:
                 GoTo Get_Timing_End
             End If
         End If
+        ' A line of a card before 4.02 has no time on scale; it is shown and kept as 0.
+        If iFields_No_Min = 4 Then SplittedT = (sT4 & sTab & "0").Split(CChar(sTab))
         If IsNumeric2(SplittedT(0)) Then
             iTiming_result_index = CInt(SplittedT(0))
             If iWgt_result_counter = iTiming_result_index Then
@@ -89,8 +91,7 @@ Get_Timing:
                         End If
                         ' Add date after time
                         If IsNumeric2(SplittedT(3)) Then
-                            ' On this path only the five-field format reaches Show_Timing.
-                            If iFields_No_Min = 5 Then
+                            If SplittedT.Length = 5 Then
                                 If IsNumeric2(SplittedT(4)) Then
                                     Show_Timing(fMark1, fMark2)
                                 End If
@@ -108,6 +109,7 @@ Get_Timing:
                     sT3 = sT2.Trim
                     sT4 = sT3.Replace(" ", "")
                     SplittedT = sT4.Split(CChar(sTab))
+                    If iFields_No_Min = 4 Then SplittedT = (sT4 & sTab & "0").Split(CChar(sTab))
                     Show_TimingPrev(fMark1, fMark2)
                 Else
                 End If

@@ -195,9 +195,9 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
             iNumber_Laps_RS422 = 35
         End If
         ' Each pass resends the request. A reply whose first CR lies before position
-        ' iNumberLapsTime is treated as short and sends control back here to request again.
+        ' iNumberLapsTime is treated as short and sends control back here to request again, at
+        ' most 3 times; the 4th short reply is joined to the chunks read before it.
         Do
-            iLapsTime = 0
             k = -1
             ' Stale bytes are dropped before writing, so an earlier answer is not read as the
             ' reply to this request.
@@ -231,10 +231,10 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
                         End If
                         If i1 > 0 Then
                             sCurrRead = ""
-                            For iLastIndex = 0 To i1
+                            For iLastIndex = 0 To i1 - 1
                                 sCurrRead &= sRtrnItem(iLastIndex)
                             Next iLastIndex
-                            sRtrn = sCurrRead
+                            sRtrn = sCurrRead & sRtrn.Substring(0, iM)
                         Else
                             GoTo Reading_is_Done
                         End If
@@ -242,7 +242,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
                     End If
                     ' Chunks without a CR are kept in sRtrnItem (indices 0 to 100). After 101
                     ' chunks the inner loop exits and the request is sent again.
-                    sRtrnItem(i1) = sRtrn
+                    sRtrnItem(i1) = sRtrn.Substring(0, k)
                     i1 += 1
                     If i1 > 100 Then
                         Exit Do

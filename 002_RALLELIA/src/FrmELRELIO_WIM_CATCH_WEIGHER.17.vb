@@ -759,8 +759,8 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
                     If GlobalConsts.IsNumeric2(s) Then
                         ' A number too large for Int32 throws and also lands in the Catch.
                         iStatus = Convert.ToInt32(s)
-                        ' This is the only path with an explicit Return, and it is taken only for
-                        ' a status from 0 to 19.
+                        ' A status from 0 to 19 returns here; other values and the error codes
+                        ' (-2 to -5) return at the end.
                         If iStatus >= 0 And iStatus <= 19 Then
 
                             Return iStatus
@@ -778,6 +778,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         Catch ex As Exception
             iStatus = -5 'Error reading data from CAW.
         End Try
+        Return iStatus
     End Function
 
 End Class

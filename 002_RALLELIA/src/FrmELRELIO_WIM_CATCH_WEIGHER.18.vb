@@ -89,7 +89,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
                     ' for the "Fill-mode" check further down.
                     Code_message = str_rec.Substring(0, nVW - 1)
                     If IsNumeric(Code_message) Then
-                        str_rec = nCode
+                        str_rec = Code_message
 
                     Else
 
@@ -270,6 +270,7 @@ Sltab_ok:
         End If
 
 End_Loop:
+        Do_Loop_Requests()
         System.Windows.Forms.Application.DoEvents()
     End Sub
 

@@ -60,8 +60,4 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         IO.File.WriteAllText("Appl_Name.txt", sApplicationName & vbCrLf & sCard_version & vbCrLf & Now.ToString() & vbCrLf)
     End Sub
 
-    ' The Operate-mode loop (results, history, logging); written by a later issue.
-    Public Sub Do_mainLoop_Operate()
-    End Sub
-
 End Class

@@ -726,7 +726,7 @@ RS485Address0:
         x = spom.IndexOf("Write Error - Bytes Written ")
 
         ' A write failure ends the program. Otherwise the RS-485 address is activated again.
-        If x > 0 Then
+        If x >= 0 Then
             System.Windows.Forms.MessageBox.Show("Card not connected", "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End
         Else

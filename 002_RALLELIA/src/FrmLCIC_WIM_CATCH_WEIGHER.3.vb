@@ -899,7 +899,7 @@ Try_Again:
     End Sub
 
     Public Sub Do_txt_enabled(ByVal FT As Boolean)
-
+        Do_Txt_Enable_coll(FT)
         txtFilter1.Enabled = FT
         txtFilter2.Enabled = FT
         txtDecimator.Enabled = FT
@@ -927,7 +927,6 @@ Try_Again:
 
         ChkWithPC.Enabled = FT
         chkAutoZeroAct.Enabled = FT
-        Do_Txt_Enable_coll(FT)
 
         GrRejectTypes.Enabled = FT
 
@@ -967,8 +966,9 @@ Try_Again:
     Private Sub FrmLCIC_WIM_CATCH_WEIGHER_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _
                                                     Me.MouseMove
 
-        Cursor_X = e.X
-        Cursor_Y = e.Y
+        ' Taken from the screen: an event passed on from a disabled control may carry its own coordinates.
+        Cursor_X = PointToClient(MousePosition).X
+        Cursor_Y = PointToClient(MousePosition).Y
 
         ' This runs only after a mouse-down on the form. Over the Save button, "Data not changed"
         ' is shown when nothing changed. Moving off the button clears that message.

@@ -199,7 +199,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         iCounterStatmath2 = 0
 
         iCurrApplStatus = ciApplStatusAdvanced_Stop
-        RunStatistics_Test2_Flag = False
+        RunStatistics_Test2_Flag = False : RunStatistics_Test_Flag = False
 
         Me.btnStartStatistics.Enabled = True ' Now can start counting again   ' changed order
         ' Keeps Stop enabled exactly when Start is not.

@@ -382,8 +382,8 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 
     ''' <summary>
     ''' Firmware versions are held in thousandths, so 2150 is shown as V2.15. The range accepted
-    ''' here reaches 100 above iCard_VersionfromModeMax, while Read_IgnoreINOUT_Unit forces ms for
-    ''' anything above iCard_VersionfromModeMax itself.
+    ''' here reaches 100 above iCard_VersionfromModeMax, the same range Read_IgnoreINOUT_Unit keeps
+    ''' the board's units in.
     ''' </summary>
     Public Function IsAppl_Percent_Supports_IgnoreTime() As Boolean
         If iCard_VersionfromMode < iCard_VersionfromModeMin _
@@ -415,7 +415,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 
         Read_LCIC_WIM_TXTBOX(cA_IgnoreINOUT_Unit_N, txtIgnoreINOUTUnit, iIgnoreINOUT_Unit, "0", "0")
         If (iCard_VersionfromMode < iCard_VersionfromModeMin) Or _
-            (iCard_VersionfromMode > iCard_VersionfromModeMax) Then
+            (iCard_VersionfromMode > iCard_VersionfromModeMax + 100) Then
             ' Firmware outside the range, or a stored value outside 0 to 3, falls back to 0, with
             ' both units in ms.
             iIgnoreINOUT_Unit = 0

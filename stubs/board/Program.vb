@@ -11,26 +11,34 @@
 ' weight between the sensors and ramps down over the OUT time. A/D count = 20000 (empty scale)
 ' + load / factor (register 7) + a fixed pseudo-noise of -3..3 counts. Weight = (A/D averaged over
 ' register 23 ms - zero (register 6)) * factor, rounded to the resolution of register 5.
-' Inputs: 1 = IN sensor, 2 = OUT sensor (polarity register 828).
+' Inputs: 1 = IN sensor, 2 = OUT sensor (polarity register 828), 3 = static mode (on when the
+' environment names BOARD_STATIC); "Z" (manual zero, stand-in's letter) then zeroes the scale.
+' "s" is 18 (pause) while an item stays between the sensors longer than register 807. "w" answers
+' READY, or "StartErr =" with the bits of the parameters that contradict each other.
 ' "F" starts fast mode (the capture command is not in the code; this is the stand-in's choice):
-' one line "<weight in resolution steps>"+CR every 1 + register 919 ms, sent in portions of the
-' block size that "h" takes from register 904, until "x" (reply "xms=<capture ms>"+CR).
+' one line "<weight in units of the resolution's last digit>"+CR (the program's Resolution_factor:
+' 0.1 for resolution 0.5) every 1 + register 919 ms, sent in portions of the block size that "h"
+' takes from register 904, until "x" (reply "xms=<capture ms>"+CR). The board keeps that capture:
+' "K" answers its line count, "D" (stand-in's letter) sends its lines again in portions of the block
+' size with register 919 ms after each line, then "Dms=<capture ms>"+CR; "x" stops that read-back.
 ' RS485: a run of the same command character (sent 5 times at an address) counts once; ":999"+CR
 ' answers "<address> OK", ":<address>"+CR selects ("A<address>") or deselects the board.
 Module Program
     ReadOnly Inv As CultureInfo = CultureInfo.InvariantCulture
     ReadOnly Res() As Double = {0.0001, 0.0002, 0.0005, 0.001, 0.002, 0.005, 0.01, 0.02, 0.05, 0.1, 0.2, 0.5, 1, 2, 5, 10, 20, 50}
-    Const Version As String = "4.30"
+    ReadOnly Version As String = If(Environment.GetEnvironmentVariable("BOARD_VERSION"), "4.30") ' firmware version, "V" and "~"
     Const Offset As Long = 20000 ' A/D count of the empty scale; register 6 (zero) starts there
     Dim Regs As New Dictionary(Of Integer, Double)
     Dim Items As New List(Of Double()) ' weight, in, between, out, start (ms)
     Dim Port As SerialPort
     ReadOnly Clock As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
     ReadOnly Trace As Boolean = Environment.GetEnvironmentVariable("BOARD_TRACE") IsNot Nothing
+    ReadOnly StaticMode As Boolean = Environment.GetEnvironmentVariable("BOARD_STATIC") IsNot Nothing
     Dim Line As String, LineAt As Long, PendingW As Integer = -1
     Dim LastCmd As Char, LastCmdAt As Long = -100
     Dim Addr As Integer, Selected As Boolean = True
-    Dim FastFrom As Long = -1, FastLines As Integer, FastBuf As New StringBuilder, Captured As Integer, Block As Integer
+    Dim FastFrom As Long = -1, FastLines As Integer, FastBuf As New StringBuilder, Block As Integer
+    Dim Capt As New List(Of String), CaptMs As Long, DumpAt As Long = -1, DumpLines As Integer
     Dim Cleared As Integer, QFrom As Long = -1, QDue As Long = -1
 
     Sub Main(args As String())
@@ -105,7 +113,7 @@ Module Program
         ElseIf c = ":"c OrElse (Selected AndAlso FastFrom < 0 AndAlso (c = "R"c OrElse c = "W"c OrElse
                 (PendingW >= 0 AndAlso "0123456789+-.".IndexOf(c) >= 0))) Then
             Line = c : LineAt = t
-        ElseIf Selected AndAlso (FastFrom < 0 OrElse c = "x"c) AndAlso "VI~?<OxSKh/nsTtGQNPYwF".IndexOf(c) >= 0 Then
+        ElseIf Selected AndAlso ((FastFrom < 0 AndAlso DumpAt < 0) OrElse c = "x"c) AndAlso "VI~?<OxSKh/nsTtGQNPYwFZD".IndexOf(c) >= 0 Then
             If c = LastCmd AndAlso t - LastCmdAt < 3 Then Return
             LastCmd = c : LastCmdAt = t : PendingW = -1
             If Trace Then Console.WriteLine(t & " " & c)
@@ -153,31 +161,33 @@ Module Program
             Case "<"c : Send(Adc(t) & vbCr)
             Case "I"c
                 Dim p = Phase(t), nc = Regs(828) = 0
-                Send("00" & Bit((p = 3) Xor nc) & Bit((p = 1) Xor nc) & vbCr)
+                Send("0" & Bit(StaticMode) & Bit((p = 3) Xor nc) & Bit((p = 1) Xor nc) & vbCr)
             Case "O"c
                 Dim busy = Phase(t) > 0, inR = r >= 0 AndAlso InRange(r)
                 Dim out2 = If(Regs(843) = 0, busy, inR AndAlso Within(t, r, 839, 840))
                 Send(Bit(r >= 0 AndAlso TimingError(r)) & Bit(r >= 0 AndAlso Not inR AndAlso Within(t, r, 841, 842)) & Bit(out2) & Bit(Not busy) & vbCr)
             Case "x"c
+                DumpAt = -1
                 If FastFrom >= 0 Then
-                    Captured = FastLines
-                    Send(FastBuf.ToString() & "xms=" & (t - FastFrom) & vbCr)
+                    CaptMs = t - FastFrom
+                    Send(FastBuf.ToString() & "xms=" & CaptMs & vbCr)
                     FastFrom = -1 : FastBuf.Clear()
                 Else
                     Send("xms=0" & vbCr)
                 End If
-            Case "F"c : FastFrom = t : FastLines = 0
+            Case "F"c : FastFrom = t : FastLines = 0 : FastBuf.Clear() : Capt.Clear()
+            Case "D"c : DumpAt = t : DumpLines = 0 : FastBuf.Clear()
             Case "S"c : Addr = CInt(Regs(301)) : Send("S" & vbCr)
-            Case "K"c : Send("K=" & Captured & vbCr)
+            Case "K"c : Send("K=" & Capt.Count & vbCr)
             Case "h"c : Block = CInt(Regs(904)) : Send("h" & vbCr)
             Case "/"c : Send("/" & vbCr)
             Case "n"c : Send("#" & Addr & vbCr)
-            Case "s"c : Send("s" & Phase(t) & vbCr)
+            Case "s"c : Send("s" & If(Paused(t), 18, Phase(t)) & vbCr)
             Case "T"c, "t"c
                 Dim i = If(c = "T"c, r, r - 1), f() As Double = {0, 0, 0, 0}
                 If i >= 0 Then f = Items(i)
-                Send(String.Format(Inv, "{0,8}" & vbTab & "{1,8}" & vbTab & "{2,8}" & vbTab & "{3,8}" & vbTab & "{4,8}",
-                    If(i >= 0, i + 1 - Cleared, 0), f(1), f(2), f(3), f(1) + f(2) + f(3)) & vbCr)
+                Send(String.Format(Inv, "{0,8}" & vbTab & "{1,8}" & vbTab & "{2,8}" & vbTab & "{3,8}" & If(Double.Parse(Version, Inv) < 4.02, "", vbTab & "{4,8}"),
+                    If(i >= 0, i + 1 - Cleared, 0), f(1), f(2), f(3), f(1) + f(2) + f(3)) & vbCr) ' time on scale from 4.02
             Case "G"c : Send(Fmt(If(r >= 0, Result(r), 0)) & vbCr)
             Case "Q"c : QFrom = t : QDue = t + CLng(Regs(845)) : Send("<Q" & vbCr)
             Case "N"c, "P"c
@@ -190,9 +200,13 @@ Module Program
                     Dump(c, from, from + CLng(Regs(845)), Nothing)
                 End If
             Case "Y"c : Cleared = Done(t) : Send("Y" & vbCr)
-            Case "w"c
-                Dim p = Phase(t)
-                Send("w" & vbCr & If(p = 0, "READY", "StartErr =" & p) & vbCr)
+            Case "w"c ' the program reads 50 bytes and takes the number at their end
+                Dim er = If(Regs(806) > Regs(807), 2, 0) Or If(Regs(811) > Regs(812), 4, 0) Or If(Regs(812) > Regs(4), 8, 0) Or
+                    If(Regs(822) > Regs(824), 16, 0) Or If(Regs(821) > Regs(822), 32, 0) Or If(Regs(834) > Regs(833), 128, 0)
+                Send("w" & vbCr & If(er = 0, "READY" & vbCr, "StartErr =" & er.ToString().PadLeft(38)))
+            Case "Z"c
+                If StaticMode Then Regs(6) += Net(t, Math.Max(1, CInt(Regs(23)))) / Factor()
+                Send("Z" & vbCr)
         End Select
     End Sub
 
@@ -200,11 +214,18 @@ Module Program
         If FastFrom >= 0 Then
             Dim period = 1 + Math.Max(0, CLng(Regs(919)))
             While FastFrom + FastLines * period <= t
-                FastBuf.Append(Math.Round(Net(FastFrom + FastLines * period, 1) / Resolution()).ToString(Inv)).Append(vbCr)
+                Capt.Add(Math.Round(Rounded(Net(FastFrom + FastLines * period, 1)) / 10 ^ Math.Floor(Math.Log10(Resolution()) + 0.000001)).ToString(Inv))
+                FastBuf.Append(Capt(FastLines)).Append(vbCr)
                 FastLines += 1
                 If FastLines Mod Math.Max(1, Block) = 0 Then Send(FastBuf.ToString()) : FastBuf.Clear()
             End While
         End If
+        While DumpAt >= 0 AndAlso DumpAt + DumpLines * CLng(Regs(919)) <= t
+            If DumpLines = Capt.Count Then Send(FastBuf.ToString() & "Dms=" & CaptMs & vbCr) : FastBuf.Clear() : DumpAt = -1 : Exit While
+            FastBuf.Append(Capt(DumpLines)).Append(vbCr)
+            DumpLines += 1
+            If DumpLines Mod Math.Max(1, Block) = 0 Then Send(FastBuf.ToString()) : FastBuf.Clear()
+        End While
         If QDue >= 0 AndAlso t >= QDue Then QDue = -1 : Send("Q>" & vbCr)
     End Sub
 
@@ -284,6 +305,13 @@ Module Program
         Dim n = 0
         While n < Items.Count AndAlso Ends(n) <= t : n += 1 : End While
         Return n
+    End Function
+
+    Function Paused(t As Long) As Boolean
+        For Each it In Items
+            If t >= it(4) + it(1) + Regs(807) AndAlso t < it(4) + it(1) + it(2) Then Return True
+        Next
+        Return False
     End Function
 
     Function Phase(t As Long) As Integer ' 0 scale free, 1 on IN sensor, 2 between sensors, 3 on OUT sensor

@@ -1,0 +1,210 @@
+Imports RALLELIA
+Imports System.Globalization
+
+' Operate mode (Do_mainLoop_Operate) against the board stand-in, whose items pass over the scale
+' about once a second. The stand-in never holds the activation code (register 555), so what the
+' loop gates on it (Clear totals, "Y") stays blocked.
+Public Class OperateTests
+    ' Boxes in turn: 250 kg (IN 30 ms, relevant 160), 2000 kg (IN 40, 170: over the max. weight
+    ' 1000, error 405), 50 kg (IN 30, 160: under the min. weight 100, error 403).
+    Private Shared ReadOnly Wgts() As String = {"250.0", "2000.0", "50.0"}, Errs() As String = {"0", "405", "403"}
+    Private Shared Function Items(Optional w As String = Nothing) As String
+        Return String.Join(vbLf, Enumerable.Range(0, 300).Select(Function(i) If(w, Wgts(i Mod 3)) & If(i Mod 3 = 1, " 40", " 30") & " 100 30 800"))
+    End Function
+
+    Private Shared Function Start(h As BoardHarness) As FrmELRELIO_WIM_CATCH_WEIGHER
+        Appldir = h.Dir : Caption_defined_Flag = False
+        Master_M_Form = New FrmELRELIO_WIM_CATCH_WEIGHER
+        Dim f = Master_M_Form
+        h.Show(f, Function() f.TimerMainLoop.Enabled, 40000)
+        Return f
+    End Function
+
+    ' Pumps with the main loop running until cond holds. A loop pass that Run cuts short leaves the
+    ' timer off, and under Mono marked busy (it then never ticks again): both are undone.
+    Private Shared Function Wait(h As BoardHarness, f As FrmELRELIO_WIM_CATCH_WEIGHER, cond As Func(Of Boolean), Optional ms As Integer = 40000, Optional start As Action = Nothing) As Boolean
+        Dim ok = h.Run(start, cond, ms)
+        GetType(Timer).GetField("Busy", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.SetValue(f.TimerMainLoop, False)
+        f.TimerMainLoop.Enabled = True
+        Return ok
+    End Function
+
+    Private Shared Function Total(f As FrmELRELIO_WIM_CATCH_WEIGHER) As Integer
+        Return CInt(f.LbLItemsTotalT_o.Text)
+    End Function
+
+    Private Shared Sub Raise(c As Control, name As String, e As EventArgs)
+        GetType(Control).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e})
+    End Sub
+
+    Private Shared Sub Click(c As Control)
+        Raise(c, "OnClick", EventArgs.Empty)
+    End Sub
+
+    ' The history's lines as {box number, weight}.
+    Private Shared Function Hist(f As FrmELRELIO_WIM_CATCH_WEIGHER) As String()()
+        Return f.LstbxHistory.Items.Cast(Of String).Select(Function(s) s.Split({" "c}, StringSplitOptions.RemoveEmptyEntries).Reverse().Take(2).Reverse().ToArray()).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub Stop_and_Start_operating()
+        Using h As New BoardHarness("rall-op-start", Items())
+            Dim f = Start(h)
+            Assert.True(Wait(h, f, Function() Total(f) >= 1))
+            Click(f.btnStartOperate)
+            Dim n = Total(f)
+            Wait(h, f, Function() False, 3000)
+            Assert.Equal({"Start", CStr(n)}, {f.btnStartOperate.Text, CStr(Total(f))})
+            Assert.True(Wait(h, f, Function() Total(f) > n, start:=Sub() Click(f.btnStartOperate)))
+            Click(f.btnStartOperate)
+            f.txtMaxWeight.Text = "900.0"
+            h.Answers.Add(Tuple.Create("Some parameters have changed", DialogResult.Cancel))
+            Assert.True(Wait(h, f, Function() h.Boxes.Any(Function(b) b.Contains("Some parameters have changed")), start:=Sub() Click(f.btnStartOperate)))
+            Assert.Equal("Start", f.btnStartOperate.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Each_result_shows_its_weight_timing_and_error()
+        Using h As New BoardHarness("rall-op-result", Items())
+            Dim f = Start(h)
+            Assert.True(Wait(h, f, Function() Total(f) >= 3))
+            Click(f.btnStartOperate)
+            Assert.All(Hist(f), Sub(x) Assert.Equal(Wgts((CInt(x(0)) - 1) Mod 3), x(1)))
+            Dim i = (CInt(Hist(f).Last()(0)) - 1) Mod 3
+            Assert.Equal({Wgts(i), If(i = 1, "40", "30"), "100", "30", If(i = 1, "170", "160"), Errs(i)},
+                         {f.DLEDResultWeight.Text, f.LbLIN_SensorTime.Text, f.LbLBetweenSensorsTime.Text, f.LbLOUT_SensorTime.Text, f.LbLOn_scale_Time.Text, f.LbLErrorCode.Text})
+            Assert.Equal(i = 0, f.GrErrors.BackColor = Drawing.SystemColors.Control)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Totals_count_the_results_and_Clear_stays_restricted()
+        Using h As New BoardHarness("rall-op-totals", Items(), {"BOARD_TRACE=1"})
+            Dim f = Start(h)
+            Assert.True(Wait(h, f, Function() Total(f) >= 3))
+            Dim sum = Hist(f).Sum(Function(x) Single.Parse(x(1), CultureInfo.InvariantCulture))
+            Assert.Equal({CStr(f.LstbxHistory.Items.Count), sum.ToString("0.0")}, {f.LbLItemsTotalT_o.Text, f.LbLTotalWeight.Text})
+            h.Answers.Add(Tuple.Create("Are you sure you want to clear", DialogResult.Yes))
+            Assert.True(Wait(h, f, Function() h.Boxes.Any(Function(x) x.Contains("Are you sure")), start:=Sub() Click(f.BtnClearTotalWeight)))
+            Assert.True(Wait(h, f, Function() Total(f) >= 6))
+            Assert.DoesNotMatch("(?m) Y$", IO.File.ReadAllText("board.log"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub History_click_and_keys_show_that_box()
+        Using h As New BoardHarness("rall-op-history", Items(), {"BOARD_VERSION=4.01"}) ' 4-field timing lines
+            Dim f = Start(h)
+            Assert.True(Wait(h, f, Function() Total(f) >= 3))
+            Dim b = Hist(f).Select(Function(x) CInt(x(0))).ToArray()
+            f.LstbxHistory.SelectedIndex = 0 : Click(f.LstbxHistory)
+            Assert.Equal({"Times of Box #" & b(0) & " (ms)", If(b(0) Mod 3 = 2, "40", "30"), "0", Errs((b(0) - 1) Mod 3)}, {f.GrTiming.Text, f.LbLIN_SensorTime.Text, f.LbLOn_scale_Time.Text, f.LbLErrorCode.Text})
+            f.LstbxHistory.SelectedIndex = 1 : Raise(f.LstbxHistory, "OnKeyDown", New KeyEventArgs(Keys.Down))
+            Assert.True(Wait(h, f, Function() f.GrTiming.Text = "Times of Box #" & b(1) & " (ms)"))
+            Assert.Equal(Errs((b(1) - 1) Mod 3), f.LbLErrorCode.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Show_details_fetches_and_keeps_the_last_box()
+        Using h As New BoardHarness("rall-op-details", Items())
+            Dim f = Start(h)
+            Assert.True(Wait(h, f, Function() Total(f) >= 1))
+            Assert.True(Wait(h, f, Function() IO.Directory.Exists("HISTORY") AndAlso IO.Directory.GetFiles("HISTORY").Length > 0, start:=Sub() Click(f.btnShowDetails)))
+            Dim g = IO.File.ReadAllLines(IO.Directory.GetFiles("HISTORY")(0))
+            Assert.Contains(g, Function(l) l.StartsWith("Weight: "))
+            Assert.True(g.Count(Function(l) System.Text.RegularExpressions.Regex.IsMatch(l, "^\d+ -?\d")) > 100)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Logging_start_pause_save_clear_stop()
+        Using h As New BoardHarness("rall-op-log", Items())
+            Dim f = Start(h)
+            Assert.True(Wait(h, f, Function() Total(f) >= 1))
+            Click(f.btnLoggingStart)
+            Dim n = Total(f)
+            Assert.True(Wait(h, f, Function() Total(f) >= n + 2))
+            Click(f.btnLoggingPauseCont)
+            Dim u = f.LblLoggingUnsavedCounter.Text
+            Assert.True(Wait(h, f, Function() Total(f) >= n + 4))
+            Assert.Equal(u, f.LblLoggingUnsavedCounter.Text)
+            Click(f.btnLoggingPauseCont) : Click(f.btnLoggingSave)
+            Assert.True(Wait(h, f, Function() f.LblLoggingSavedCounter.Text = u))
+            Assert.True(Wait(h, f, Function() f.LblLoggingUnsavedCounter.Text <> "0"))
+            Click(f.btnLoggingClear) : Click(f.btnLoggingClear)
+            Assert.Equal("0", f.LblLoggingUnsavedCounter.Text)
+            Click(f.btnLoggingStart)
+            Assert.True(Wait(h, f, Function() f.btnLoggingStart.Text = "Start"))
+            Dim log = IO.File.ReadAllLines(IO.Directory.GetFiles("LOG")(0))
+            Dim res = log.SkipWhile(Function(l) l <> "Results:").Skip(4).Where(Function(l) l.Trim() <> "").ToArray()
+            Assert.Equal(CInt(u), res.Length)
+            Assert.All(res, Sub(l) Assert.Contains(l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)(0), Wgts))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Statistics_propose_a_factor_that_is_saved_to_the_board()
+        Using h As New BoardHarness("rall-op-stat", Items("500"))
+            Dim f = Start(h)
+            Assert.True(Wait(h, f, Function() Total(f) >= 1))
+            f.txtStaticWeightCalib.Text = "490"
+            Click(f.btnStartStatistics)
+            Assert.True(Wait(h, f, Function() CInt(f.LbLCounterStatistiics.Text) >= 2))
+            Assert.Equal({"500.00", "0.0000", "0.9800"}, {f.LbLAverJacobAver.Text, f.LbLAverJacobSD.Text, f.LbLCorrectionFactorCalib.Text})
+            h.Answers.Add(Tuple.Create("save into board the New Correction Factor", DialogResult.Yes))
+            Assert.True(Wait(h, f, Function() f.DLEDResultWeight.Text = "490.0", 60000, start:=Sub() Click(f.btnStopStatistics)))
+            Assert.Equal("0.9800", f.txtCorrectionFactor.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Manual_zero_error_clear_and_simulated_results()
+        Using h As New BoardHarness("rall-op-zero", Items(), {"BOARD_STATIC=1", "BOARD_TRACE=1"})
+            Dim f = Start(h)
+            Assert.True(Wait(h, f, Function() f.LbLErrorCode.Text = "405"))
+            Click(f.btnErrorClear)
+            Assert.True(Wait(h, f, Function() f.LbLErrorCode.Text = "0" AndAlso f.GrErrors.Text = "Last Error"))
+            Assert.True(Wait(h, f, Function() f.lblErrMessage.Text = "Wait, please...", start:=Sub() Click(f.btnManualZero)))
+            Assert.True(Wait(h, f, Function() f.lblErrMessage.Text = ""))
+            Assert.Matches("(?m) Z$", IO.File.ReadAllText("board.log"))
+            Raise(f, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.Shift Or Keys.G))
+            Assert.True(Wait(h, f, Function() f.LstbxHistoryWgt.Items.Contains("1.0")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Timing_line_fields_by_card_version()
+        Dim l5 = "       7" & vbTab & "      30" & vbTab & "     100" & vbTab & "      30" & vbTab & "     160" & vbCr
+        Dim l4 = "       7" & vbTab & "      30" & vbTab & "     100" & vbTab & "      30"
+        Assert.Equal({"7", "30", "100", "30", "160"}, FrmELRELIO_WIM_CATCH_WEIGHER.Get_Timing_Fields(l5, 4.3))
+        Assert.Null(FrmELRELIO_WIM_CATCH_WEIGHER.Get_Timing_Fields(l4, 4.3))
+        Assert.Equal(4, FrmELRELIO_WIM_CATCH_WEIGHER.Get_Timing_Fields(l4, 4.01).Length)
+        Assert.Null(FrmELRELIO_WIM_CATCH_WEIGHER.Get_Timing_Fields(l5.Replace("100", "1x0"), 4.3))
+        Assert.Null(FrmELRELIO_WIM_CATCH_WEIGHER.Get_Timing_Fields("", 4.3))
+    End Sub
+
+    <Fact>
+    Public Sub Reject_mark_by_reject_type()
+        ' 23 inside/outside, 13 under/over, 53 inside/over, 43 inside/under, 0 off
+        Dim r = Function(w As Single, t As Integer) FrmELRELIO_WIM_CATCH_WEIGHER.Get_Reject_Prefix(w, 100, 1000, t)
+        Assert.Equal({"+", "-", " "}, {r(1001, 23), r(99, 23), r(500, 23)})
+        Assert.Equal({"+", "-"}, {r(1001, 13), r(99, 13)})
+        Assert.Equal({"+", " "}, {r(1001, 53), r(99, 53)})
+        Assert.Equal({" ", "-"}, {r(1001, 43), r(99, 43)})
+        Assert.Equal({" ", " "}, {r(1001, 0), r(99, 0)})
+    End Sub
+
+    <Fact>
+    Public Sub Statistics_mean_deviation_and_factor()
+        Using f As New FrmELRELIO_WIM_CATCH_WEIGHER
+            GetType(FrmELRELIO_WIM_CATCH_WEIGHER).GetField("RunStatistics_Test2_Flag", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f, True)
+            f.txtStaticWeightCalib.Text = "100"
+            For Each w In {"98", "99", "106"} : f.Do_Statistics_Test2_Math(w) : Next
+            ' mean 101, population deviation sqrt(38/3), factor 100 / (101 / board factor 1)
+            Assert.Equal({"3", "101.00", "3.5590", "0.9901", "2", "1"},
+                         {f.LbLCounterStatistiics.Text, f.LbLAverJacobAver.Text, f.LbLAverJacobSD.Text, f.LbLCorrectionFactorCalib.Text, f.LbLUnderCounter.Text, f.LbLOverCounter.Text})
+        End Using
+    End Sub
+End Class
