@@ -92,7 +92,7 @@ case "${1:-}" in
     # The tests run the programs in-process against the stand-in (tests/Shared/BoardHarness.vb).
     export MONO_IOMAP=all MONO_REGISTRY_PATH=$root/rundir/test-registry LD_PRELOAD=$native/ptyfix.so \
         LD_LIBRARY_PATH="$native${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
-    on_display dotnet test "$root/All.slnx" "${@:2}"
+    on_display dotnet test "$root/All.slnx" -m:1 "${@:2}"
     ;;
 MELRINIA | RALLELIA)
     proj=$(ls "$root"/00?_"$1"/src/"$1".vbproj)

@@ -48,15 +48,11 @@ Public Class StartTests
     ' A 250 kg item lies on the scale 7.1 s to 10.1 s after the stand-in starts (the start-up takes ~5 s).
     <Fact>
     Public Sub Live_weight_follows_the_board()
-        Using h As New BoardHarness("mel-live", "250 100 3000 100 7000", {"BOARD_TRACE=1"})
+        Using h As New BoardHarness("mel-live", "250 100 3000 100 7000")
             Dim f = Start(h), a0 = f.DLED_A2D.Text
             h.Run(Nothing, Function() f.DLED_A2D.Text <> a0, 3000)
             Dim empty = CInt(f.DLED_A2D.Text), w0 = CDbl(f.DLED_Weight.Text)
-            Dim sw = Stopwatch.StartNew()
-            h.Run(Nothing, Function()
-                               IO.File.AppendAllText("/tmp/h6live.txt", sw.ElapsedMilliseconds & " " & f.TimerMainLoop.Enabled & " " & f.LbLLoopTime_ms.Text & " " & f.DLED_Weight.Text & " " & f.DLED_A2D.Text & " " & h.Dir & vbLf)
-                               Return CDbl(f.DLED_Weight.Text) > 200
-                           End Function, 10000)
+            h.Run(Nothing, Function() CDbl(f.DLED_Weight.Text) > 200, 10000)
             h.Run(Nothing, Function() False, 600) ' a reading on the item's flat top
             ClosePort()
             Assert.InRange(empty, 19990, 20010)

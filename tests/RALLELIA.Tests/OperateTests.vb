@@ -101,8 +101,12 @@ Public Class OperateTests
             f.LstbxHistory.SelectedIndex = 0 : Click(f.LstbxHistory)
             Assert.Equal({"Times of Box #" & b(0) & " (ms)", If(b(0) Mod 3 = 2, "40", "30"), "0", Errs((b(0) - 1) Mod 3)}, {f.GrTiming.Text, f.LbLIN_SensorTime.Text, f.LbLOn_scale_Time.Text, f.LbLErrorCode.Text})
             f.LstbxHistory.SelectedIndex = 1 : Raise(f.LstbxHistory, "OnKeyDown", New KeyEventArgs(Keys.Down))
-            Assert.True(Wait(h, f, Function() f.GrTiming.Text = "Times of Box #" & b(1) & " (ms)"))
-            Assert.Equal(Errs((b(1) - 1) Mod 3), f.LbLErrorCode.Text)
+            Dim err = "" ' taken with the timing: the loop may show a new box before Run returns
+            Assert.True(Wait(h, f, Function()
+                                       err = f.LbLErrorCode.Text
+                                       Return f.GrTiming.Text = "Times of Box #" & b(1) & " (ms)"
+                                   End Function))
+            Assert.Equal(Errs((b(1) - 1) Mod 3), err)
         End Using
     End Sub
 

@@ -207,7 +207,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub Error_code_click_describes_the_code()
         Using f As New FrmELRELIO_WIM_CATCH_WEIGHER
-            Master_M_Form = f : Flag_Frm_ErrorDescription_OPEN = False
+            Master_M_Form = f : Flag_Frm_ErrorDescription_OPEN = False : sActual_result_weight = ""
             f.LbLErrorCode.Text = "403" : Click(f.LbLErrorCode)
             Assert.True(Flag_Frm_ErrorDescription_OPEN)
             Assert.StartsWith("403 Actual result weight  too low", Frm_ErrorDescription.LbLErrorDescription.Text)

@@ -12,7 +12,7 @@ Public Class BoardHarness
     Public DefaultAnswer As DialogResult = DialogResult.OK ' for boxes no answer matches
     Public StopAt As String ' a box with this fragment ends Run at once (for paths that go on to End)
     Private ReadOnly oldDir As String = Environment.CurrentDirectory
-    Private done As Boolean, aborting As Boolean, until As Func(Of Boolean), deadline As DateTime
+    Private done As Boolean, aborting As Boolean, until As Func(Of Boolean), deadline As DateTime, doneAt As DateTime
 
     ' items: lines of an items file (stubs/board/Program.vb), env: "NAME=value" for the stand-in.
     Public Sub New(name As String, Optional items As String = Nothing, Optional env As String() = Nothing)
@@ -36,7 +36,6 @@ Public Class BoardHarness
 
     ' An exception out of an event handler (WinForms would show its dialog): recorded like a box.
     Private Sub Unhandled(sender As Object, e As Threading.ThreadExceptionEventArgs)
-        T("unhandled " & e.Exception.GetType().Name & " " & New StackTrace().FrameCount)
         If Not TypeOf e.Exception Is Threading.ThreadAbortException Then Boxes.Add("Exception: " & e.Exception.ToString())
         If aborting Then Threading.Thread.CurrentThread.Abort() ' Mono's WndProc swallows it: go on unwinding
     End Sub
@@ -82,12 +81,13 @@ Public Class BoardHarness
                    End Sub, cond, timeoutMs)
     End Function
 
-    ' Runs start, then pumps messages until cond holds (True) or timeoutMs passes (False). cond and
-    ' the box script are checked by a timer, which also ticks inside the program's own loops and
-    ' modal boxes; when the run ends there (or at StopAt), the program's code is unwound by aborting
-    ' this thread's run (its Finally blocks run) and Run returns.
+    ' Runs start, then pumps messages until cond holds (True, even if the program code that goes on
+    ' below changes it again) or timeoutMs passes (False). cond and the box script are checked by a
+    ' timer, which also ticks inside the program's own loops and modal boxes. Program code still
+    ' running below that tick a second after cond holds (waiting for the user), or at
+    ' StopAt or the timeout, is unwound with Thread.Abort (its Finally blocks run).
     Public Function Run(start As Action, cond As Func(Of Boolean), Optional timeoutMs As Integer = 20000) As Boolean
-        done = False : until = cond : deadline = DateTime.Now.AddMilliseconds(timeoutMs)
+        done = False : doneAt = Nothing : until = cond : deadline = DateTime.Now.AddMilliseconds(timeoutMs)
         Dim thr = Mwf.GetProperty("Current", SF).GetValue(Nothing), ctx = Mwf.GetProperty("Context").GetValue(thr)
         Using tm As New System.Windows.Forms.Timer With {.Interval = 20}
             AddHandler tm.Tick, AddressOf Tick
@@ -99,7 +99,7 @@ Public Class BoardHarness
                     Application.DoEvents() : Threading.Thread.Sleep(5)
                 End While
             Catch ex As Threading.ThreadAbortException
-                Threading.Thread.ResetAbort() : T("caught") : aborting = False
+                Threading.Thread.ResetAbort() : aborting = False
                 ' What the ends of the unwound modal loops would have done (Mono's RunLoop has no Finally).
                 Dim modal = GetType(Form).GetField("is_modal", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
                 For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.IsHandleCreated).ToArray()
@@ -110,13 +110,9 @@ Public Class BoardHarness
                 Application.DoEvents() ' takes the quit message the unwound loop left
             End Try
         End Using
-        T("run end " & done)
-        Return cond()
+        Return doneAt <> Nothing OrElse cond()
     End Function
 
-    Shared Sub T(m As String)
-        If Environment.GetEnvironmentVariable("H6TRACE") IsNot Nothing Then IO.File.AppendAllText("/tmp/h6t.txt", Now.ToString("HH:mm:ss.fff ") & m & vbLf)
-    End Sub
     Private Const SF = Reflection.BindingFlags.Static Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
     Private Shared ReadOnly Mwf As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.Application+MWFThread")
     Private Shared Sub XplatUI(name As String, ParamArray args As Object())
@@ -128,20 +124,22 @@ Public Class BoardHarness
             If f.GetType().Name <> "MessageBoxForm" OrElse f.Tag IsNot Nothing Then Continue For
             Dim s = f.Text & ": " & CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f))
             f.Tag = s
-            If done Then f.DialogResult = DialogResult.OK : Continue For ' a box a Catch block shows while unwinding
-            Boxes.Add(s) : T("box " & s.Substring(0, 20))
-            If StopAt IsNot Nothing AndAlso s.Contains(StopAt) Then done = True : Exit For
+            If aborting Then f.DialogResult = DialogResult.OK : Continue For ' a box a Catch block shows while unwinding
+            Boxes.Add(s)
+            If StopAt IsNot Nothing AndAlso s.Contains(StopAt) Then done = True : doneAt = Nothing : Exit For
             Dim a = Answers.FirstOrDefault(Function(x) s.Contains(x.Item1))
             f.DialogResult = If(a Is Nothing, DefaultAnswer, a.Item2)
         Next
         Try
-            If Not done Then done = DateTime.Now > deadline OrElse until()
+            If Not done AndAlso DateTime.Now > deadline Then done = True : doneAt = Nothing
+            If Not done AndAlso until() Then done = True : doneAt = DateTime.Now
         Catch
         End Try
-        ' Program code between this tick and Run: unwind it (it may wait for the user or go on to End).
-        If done AndAlso sender IsNot Nothing AndAlso New StackTrace().GetFrames().TakeWhile(Function(fr) fr.GetMethod().Name <> "Run" OrElse fr.GetMethod().DeclaringType IsNot GetType(BoardHarness)).
+        ' Program frames between this tick and Run: unwind them.
+        If done AndAlso sender IsNot Nothing AndAlso DateTime.Now > doneAt.AddSeconds(1) AndAlso New StackTrace().GetFrames().
+                TakeWhile(Function(fr) fr.GetMethod().Name <> "Run" OrElse fr.GetMethod().DeclaringType IsNot GetType(BoardHarness)).
                 Any(Function(fr) fr.GetMethod().DeclaringType IsNot Nothing AndAlso Not {GetType(Form).Assembly, GetType(Object).Assembly, GetType(BoardHarness).Assembly}.Contains(fr.GetMethod().DeclaringType.Assembly)) Then
-            T("abort") : aborting = True : Threading.Thread.CurrentThread.Abort()
+            aborting = True : Threading.Thread.CurrentThread.Abort()
         End If
     End Sub
 
