@@ -74,9 +74,7 @@ Partial Public Class A2d_Weight
     Private Sub Do_Reset()
         m_CommPort.WriteCOM("S")
     End Sub
-End Class
 
-Partial Public Class A2d_Weight
     ' Fast Mode capture: "F" starts the board's stream of readings, each CR-ended, which fills rd() until
     ' the auto-stop time or Stop; "x" ends it and the board answers the rest and the capture time after "xms=".
     Private Sub ContinueReading()
@@ -118,14 +116,12 @@ Partial Public Class A2d_Weight
 
     ' What the board sent within the port's read time ("" if nothing).
     Private Function Read_Piece() As String
-        Dim n As Integer
+        Dim s As String = ""
         Try
-            n = m_CommPort.ReadCOM(iPortBufferSize)
-        Catch ex As Exception
-            If ex.Message <> "Read Error: Timeout error" Then Throw
-            Return ""
+            Read_Data_from_Board(iPortBufferSize, s)
+        Catch ex As Exception When ex.Message = "Read Error: Timeout error"
         End Try
-        Return m_CommPort.InputStreamString.Substring(0, n)
+        Return s
     End Function
 
     ' Reads the last capture back from the board into the raw-data file that Step 2 reads: "K" gives
