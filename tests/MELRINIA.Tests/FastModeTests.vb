@@ -35,7 +35,7 @@ Public Class FastModeTests
             f.m_CommPort.Close()
             Dim raw = Values("Last_Raw_Data.txt"), graph = Values(Path.Combine("DATA", "LastGraph.txt"))
             Dim text = IO.File.ReadAllText("Last_Raw_Data.txt")
-            Assert.InRange(raw.Length, 900, 1100)
+            Assert.InRange(raw.Length, 900, 1500) ' 1 ms readings over the 1 s auto-stop time and the time to stop
             Assert.Contains("Samples: " & raw.Length & vbCrLf, text)
             Assert.Contains("Card: LCIC-WIM/V4.3" & vbCrLf, text)
             Assert.Contains("Card: LCIC-WIM/V4.3" & vbCrLf, IO.File.ReadAllText(Path.Combine("DATA", "LastGraph.txt")))
