@@ -16,11 +16,6 @@ Public Class FastModeTests
         Return f
     End Function
 
-    ' What the user's click, key or leaving a box raises.
-    Private Shared Sub Raise(c As Control, method As String, e As EventArgs)
-        GetType(Control).GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e})
-    End Sub
-
     Private Shared Function Values(file As String) As String()
         Return IO.File.ReadAllLines(file).SkipWhile(Function(l) Not l.StartsWith("-999999")).Skip(1).TakeWhile(Function(l) l <> "-1, -1").ToArray()
     End Function

@@ -88,9 +88,8 @@ Public Class StartTests
             Assert.Contains("This application is supported only by these board versions:", h.Boxes.Last())
             Assert.StartsWith("Improper board version!", h.Boxes.Last())
             Assert.False(f.TimerMainLoop.Enabled)
-            Dim ver = GetType(A2d_Weight).GetField("iCard_version_EX", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
             For Each v In {3120, 3121, 4000, 4001, 4273, 4274, 5000, 5001, 5219, 5220, 6000, 6001}
-                ver.SetValue(f, v)
+                SetFld(f, "iCard_version_EX", v)
                 Dim n = h.Boxes.Count
                 h.Run(Sub() f.Do_Support_Test(), Function() True)
                 Assert.True((h.Boxes.Count > n) = {3120, 4001, 4273, 5001, 5219, 6001}.Contains(v), CStr(v))

@@ -12,34 +12,14 @@ Public Class OperateTests
         Return String.Join(vbLf, Enumerable.Range(0, 300).Select(Function(i) If(w, Wgts(i Mod 3)) & If(i Mod 3 = 1, " 40", " 30") & " 100 30 800"))
     End Function
 
-    Private Shared Function Start(h As BoardHarness) As FrmELRELIO_WIM_CATCH_WEIGHER
-        Appldir = h.Dir : Caption_defined_Flag = False
-        Master_M_Form = New FrmELRELIO_WIM_CATCH_WEIGHER
-        Dim f = Master_M_Form
-        h.Show(f, Function() f.TimerMainLoop.Enabled, 40000)
-        Return f
-    End Function
-
-    ' Pumps with the main loop running until cond holds. A loop pass that Run cuts short leaves the
-    ' timer off, and under Mono marked busy (it then never ticks again): both are undone.
+    ' Pump with a longer wait: the items pass about once a second.
     Private Shared Function Wait(h As BoardHarness, f As FrmELRELIO_WIM_CATCH_WEIGHER, cond As Func(Of Boolean), Optional ms As Integer = 40000, Optional start As Action = Nothing) As Boolean
-        Dim ok = h.Run(start, cond, ms)
-        GetType(Timer).GetField("Busy", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.SetValue(f.TimerMainLoop, False)
-        f.TimerMainLoop.Enabled = True
-        Return ok
+        Return Pump(h, f, cond, ms, start)
     End Function
 
     Private Shared Function Total(f As FrmELRELIO_WIM_CATCH_WEIGHER) As Integer
         Return CInt(f.LbLItemsTotalT_o.Text)
     End Function
-
-    Private Shared Sub Raise(c As Control, name As String, e As EventArgs)
-        GetType(Control).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e})
-    End Sub
-
-    Private Shared Sub Click(c As Control)
-        Raise(c, "OnClick", EventArgs.Empty)
-    End Sub
 
     ' The history's lines as {box number, weight}.
     Private Shared Function Hist(f As FrmELRELIO_WIM_CATCH_WEIGHER) As String()()
@@ -203,7 +183,7 @@ Public Class OperateTests
     <Fact>
     Public Sub Statistics_mean_deviation_and_factor()
         Using f As New FrmELRELIO_WIM_CATCH_WEIGHER
-            GetType(FrmELRELIO_WIM_CATCH_WEIGHER).GetField("RunStatistics_Test2_Flag", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f, True)
+            SetFld(f, "RunStatistics_Test2_Flag", True)
             f.txtStaticWeightCalib.Text = "100"
             For Each w In {"98", "99", "106"} : f.Do_Statistics_Test2_Math(w) : Next
             ' mean 101, population deviation sqrt(38/3), factor 100 / (101 / board factor 1)

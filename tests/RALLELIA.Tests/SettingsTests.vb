@@ -8,45 +8,12 @@ Imports System.Reflection
 Public Class SettingsTests
     Private Const BF = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
     Private Shared ReadOnly T As Type = GetType(FrmELRELIO_WIM_CATCH_WEIGHER)
-    Private Shared Function Fld(f As Object, n As String) As Object
-        Return T.GetField(n, BF).GetValue(f)
-    End Function
-    Private Shared Sub SetFld(f As Object, n As String, v As Object)
-        T.GetField(n, BF).SetValue(f, v)
-    End Sub
     Private Shared Function Run(f As Object, n As String, ParamArray a() As Object) As Object
         Return T.GetMethod(n, BF).Invoke(f, a)
     End Function
-    Private Shared Sub Raise(c As Control, n As String, e As EventArgs)
-        c.GetType().GetMethod(n, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
-    End Sub
-    Private Shared Sub Click(c As Control)
-        Raise(c, "OnClick", EventArgs.Empty)
-    End Sub
     Private Shared Sub Key(f As Form, k As Keys)
         Raise(f, "OnKeyDown", New KeyEventArgs(k))
     End Sub
-    Private Shared Sub Tab(f As FrmELRELIO_WIM_CATCH_WEIGHER, i As Integer)
-        f.TbC_CHW_Parameters.SelectedIndex = i : Click(f.TbC_CHW_Parameters)
-    End Sub
-
-    ' Pumps with the main loop on until cond holds; a pass that Run cuts short is undone (see OperateTests).
-    Private Shared Function Pump(h As BoardHarness, f As FrmELRELIO_WIM_CATCH_WEIGHER, cond As Func(Of Boolean), Optional ms As Integer = 20000, Optional start As Action = Nothing) As Boolean
-        Dim ok = h.Run(start, cond, ms)
-        GetType(Timer).GetField("Busy", BindingFlags.Instance Or BindingFlags.NonPublic)?.SetValue(f.TimerMainLoop, False)
-        f.TimerMainLoop.Enabled = True
-        Return ok
-    End Function
-
-    ' Starts the form on the stand-in; by default stops operating and opens "Operator Parameters".
-    Private Shared Function Start(h As BoardHarness, Optional stopped As Boolean = True) As FrmELRELIO_WIM_CATCH_WEIGHER
-        Appldir = h.Dir : Caption_defined_Flag = False
-        Master_M_Form = New FrmELRELIO_WIM_CATCH_WEIGHER
-        Dim f = Master_M_Form
-        h.Show(f, Function() f.TimerMainLoop.Enabled, 40000)
-        If stopped Then Pump(h, f, Function() f.btnStartOperate.Text = "Start", start:=Sub() f.Start_Stop_Operate()) : Tab(f, 1)
-        Return f
-    End Function
 
     ' Runs a to its end, its message boxes answered by the harness.
     Private Shared Sub Answered(h As BoardHarness, a As Action)
@@ -78,7 +45,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub Editing_a_parameter_checks_it_and_marks_the_change()
         Using h As New BoardHarness("rall-set-edit")
-            Dim f = Start(h), b = f.txtMaxTimeOnScale
+            Dim f = Start(h, stopped:=True), b = f.txtMaxTimeOnScale
             b.Text = "250"
             Assert.Equal({"LightGray", "True", "True"}, {b.BackColor.Name, CStr(f.btnSaveToBoard.Enabled), CStr(f.btnUnDoAllChanges.Enabled)})
             b.Text = "200" ' the board's value
@@ -98,7 +65,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub Options_are_marked_where_they_differ_from_the_board()
         Using h As New BoardHarness("rall-set-options")
-            Dim f = Start(h)
+            Dim f = Start(h, stopped:=True)
             Click(f.ChkZeroUponSensorIN) ' the board has 170 (off)
             f.rbUnder_Over.Checked = True
             Click(f.ChkIgnoreIN_Unit)
@@ -116,7 +83,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub Save_writes_the_changes_and_reads_them_back()
         Using h As New BoardHarness("rall-set-save", env:={"BOARD_TRACE=1"})
-            Dim f = Start(h)
+            Dim f = Start(h, stopped:=True)
             f.txtMaxTimeOnScale.Text = "250"
             f.rbUnder_Over.Checked = True
             Click(f.ChkIgnoreOUT_Unit)
@@ -141,7 +108,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub Undo_and_details_stay_refused_and_the_code_entry_gives_the_form_back()
         Using h As New BoardHarness("rall-set-gated", env:={"BOARD_TRACE=1"})
-            Dim f = Start(h)
+            Dim f = Start(h, stopped:=True)
             f.txtTBS.Text = "333"
             Click(f.btnUnDoAllChanges) : Click(f.btnShowDetails)
             Pump(h, f, Function() Cmds(h).Contains("Q"), 5000)
@@ -162,7 +129,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub Tabs_are_view_only_while_operating_and_kept_on_invalid_data()
         Using h As New BoardHarness("rall-set-tabs")
-            Dim f = Start(h, False)
+            Dim f = Start(h)
             Tab(f, 1)
             Assert.True(f.LbLOperator_parameters_Info.Visible)
             Assert.Contains("'view only'", f.LbLOperator_parameters_Info.Text)
@@ -184,7 +151,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub Virtual_keyboard_enters_values_and_its_choice_is_kept()
         Using h As New BoardHarness("rall-set-vkb")
-            Dim f = Start(h), file = IO.Path.Combine(h.Dir, "User_Keyboard_Selection.txt")
+            Dim f = Start(h, stopped:=True), file = IO.Path.Combine(h.Dir, "User_Keyboard_Selection.txt")
             Click(f.ChkVirtualKeyBoard)
             Assert.Equal(f.ChkVirtualKeyBoard.Text & ": 1", IO.File.ReadAllLines(file)(0))
             Click(f.txtIgnoreIN_time)
@@ -221,7 +188,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub Suspend_lets_another_program_use_the_board_and_Resume_takes_it_back()
         Using h As New BoardHarness("rall-set-suspend", env:={"BOARD_TRACE=1"})
-            Dim f = Start(h)
+            Dim f = Start(h, stopped:=True)
             Tab(f, 2) : Key(f, Keys.Control Or Keys.I)
             Assert.True(f.btnSuspendResume.Visible)
             Click(f.btnSuspendResume)
@@ -238,7 +205,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub Hot_keys()
         Using h As New BoardHarness("rall-set-keys")
-            Dim f = Start(h), tip = CType(Fld(f, "toolTip1"), ToolTip)
+            Dim f = Start(h, stopped:=True), tip = CType(Fld(f, "toolTip1"), ToolTip)
             Tab(f, 2)
             Raise(f.GrPortName, "OnMouseLeave", EventArgs.Empty)
             Key(f, Keys.Control Or Keys.B) : Key(f, Keys.Control Or Keys.B) ' not over the port group: nothing
@@ -262,7 +229,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub Messages_data_not_changed_and_the_blinking_pair()
         Using h As New BoardHarness("rall-set-msg")
-            Dim f = Start(h)
+            Dim f = Start(h, stopped:=True)
             Cursor.Position = f.PointToScreen(New Point(f.btnSaveToBoard.Left + 10, f.btnSaveToBoard.Top + 10))
             Dim e As New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0) ' passed on from the disabled button
             Raise(f, "OnMouseDown", e) : Raise(f, "OnMouseUp", e) : Raise(f, "OnClick", EventArgs.Empty)

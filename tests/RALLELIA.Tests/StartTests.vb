@@ -3,19 +3,6 @@ Imports RALLELIA
 ' The start-up (FrmRALLELIA_Activated) and the stopped main loop against the board stand-in, run
 ' in-process by BoardHarness. The stand-in never holds the activation code (register 555).
 Public Class StartTests
-    Private Shared Function Fld(f As Object, name As String) As Object
-        Return GetType(FrmELRELIO_WIM_CATCH_WEIGHER).GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
-    End Function
-
-    ' Shows a new main form and pumps until the start-up has started the main loop timer.
-    Private Function Start(h As BoardHarness) As FrmELRELIO_WIM_CATCH_WEIGHER
-        Appldir = h.Dir : Caption_defined_Flag = False
-        Master_M_Form = New FrmELRELIO_WIM_CATCH_WEIGHER
-        Dim f = Master_M_Form
-        h.Show(f, Function() f.TimerMainLoop.Enabled, 40000)
-        Return f
-    End Function
-
     ' Register 844 = 85 ticks "Zero upon Sensor IN" (170 clears it, see the loop test).
     <Fact>
     Public Sub Start_reads_the_board_registers_into_the_tabs()

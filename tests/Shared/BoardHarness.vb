@@ -153,3 +153,24 @@ Public Class BoardHarness
         If Dir.EndsWith("-" & Process.GetCurrentProcess().Id) Then IO.Directory.Delete(Dir, True)
     End Sub
 End Class
+
+' What the user's click or key raises on a control, and the forms' private fields, for every test class.
+Public Module FormAccess
+    Private Const BF = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public
+
+    Public Sub Raise(c As Control, method As String, e As EventArgs)
+        c.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
+    End Sub
+
+    Public Sub Click(c As Control)
+        Raise(c, "OnClick", EventArgs.Empty)
+    End Sub
+
+    Public Function Fld(o As Object, name As String) As Object
+        Return o.GetType().GetField(name, BF).GetValue(o)
+    End Function
+
+    Public Sub SetFld(o As Object, name As String, v As Object)
+        o.GetType().GetField(name, BF).SetValue(o, v)
+    End Sub
+End Module
