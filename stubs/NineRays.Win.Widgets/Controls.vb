@@ -10,13 +10,27 @@ Namespace NineRays.Win.Widgets
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e) : Invalidate()
         End Sub
-        ' Fills the part frac (0..1) of r, from the left or (vertical) from the bottom, shading c1 to c2; not smooth = blocks.
-        Friend Shared Sub DrawBar(ByVal g As Graphics, ByVal r As Rectangle, ByVal frac As Double, ByVal c1 As Color, ByVal c2 As Color, ByVal smooth As Boolean, ByVal vertical As Boolean)
+    End Class
+
+    ' The two bars: filled from the left or the bottom, in blocks unless Smooth.
+    Public MustInherit Class BarBase
+        Inherits WidgetBase
+        Private m_Smooth As Boolean
+        Public Property Smooth As Boolean
+            Get
+                Return m_Smooth
+            End Get
+            Set(ByVal v As Boolean)
+                m_Smooth = v : Invalidate()
+            End Set
+        End Property
+        ' Fills the part frac (0..1) of r, from the left or (vertical) from the bottom, shading c1 to c2.
+        Protected Sub DrawBar(ByVal g As Graphics, ByVal r As Rectangle, ByVal frac As Double, ByVal c1 As Color, ByVal c2 As Color, ByVal vertical As Boolean)
             If r.Width <= 0 OrElse r.Height <= 0 Then Return
             Dim full = If(vertical, r.Height, r.Width), n = CInt(full * Math.Max(0, Math.Min(1, frac)))
-            Dim blk = If(smooth, n, Math.Max(4, If(vertical, r.Width, r.Height) * 2 \ 3))
+            Dim blk = If(m_Smooth, n, Math.Max(4, If(vertical, r.Width, r.Height) * 2 \ 3))
             Using br As New LinearGradientBrush(r, If(vertical, c2, c1), If(vertical, c1, c2), If(vertical, LinearGradientMode.Vertical, LinearGradientMode.Horizontal))
-                For p = 0 To n - 1 Step blk + If(smooth, 0, 2)
+                For p = 0 To n - 1 Step blk + If(m_Smooth, 0, 2)
                     Dim l = Math.Min(blk, n - p)
                     If vertical Then g.FillRectangle(br, r.Left, r.Bottom - p - l, r.Width, l) Else g.FillRectangle(br, r.Left + p, r.Top, l, r.Height)
                 Next
@@ -25,9 +39,9 @@ Namespace NineRays.Win.Widgets
     End Class
 
     Public Class ProgressBar
-        Inherits WidgetBase
+        Inherits BarBase
         Private m_Min As Integer, m_Max As Integer = 100, m_Value As Integer
-        Private m_Smooth As Boolean, m_End As Color = Color.Blue
+        Private m_End As Color = Color.Blue
         Public Property Minimum As Integer
             Get
                 Return m_Min
@@ -52,14 +66,6 @@ Namespace NineRays.Win.Widgets
                 m_Value = Math.Max(m_Min, Math.Min(m_Max, v)) : Invalidate()
             End Set
         End Property
-        Public Property Smooth As Boolean
-            Get
-                Return m_Smooth
-            End Get
-            Set(ByVal v As Boolean)
-                m_Smooth = v : Invalidate()
-            End Set
-        End Property
         Public Property EndColor As Color
             Get
                 Return m_End
@@ -70,14 +76,14 @@ Namespace NineRays.Win.Widgets
         End Property
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             Dim r = Bevel.Draw(e.Graphics, ClientRectangle)
-            DrawBar(e.Graphics, r, If(m_Max > m_Min, (m_Value - m_Min) / (m_Max - m_Min), 0), SystemColors.Highlight, m_End, m_Smooth, False)
+            DrawBar(e.Graphics, r, If(m_Max > m_Min, (m_Value - m_Min) / (m_Max - m_Min), 0), SystemColors.Highlight, m_End, False)
             TextRenderer.DrawText(e.Graphics, Text, Font, r, ForeColor, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
         End Sub
     End Class
 
     Public Class LevelBar
-        Inherits WidgetBase
-        Private m_Value As Integer, m_Smooth As Boolean
+        Inherits BarBase
+        Private m_Value As Integer
         Private m_Start As Color = Color.Green, m_Middle As Color = Color.Yellow
         Public Property Value As Integer ' 0..100
             Get
@@ -85,14 +91,6 @@ Namespace NineRays.Win.Widgets
             End Get
             Set(ByVal v As Integer)
                 m_Value = Math.Max(0, Math.Min(100, v)) : Invalidate()
-            End Set
-        End Property
-        Public Property Smooth As Boolean
-            Get
-                Return m_Smooth
-            End Get
-            Set(ByVal v As Boolean)
-                m_Smooth = v : Invalidate()
             End Set
         End Property
         Public Property StartColor As Color
@@ -112,7 +110,7 @@ Namespace NineRays.Win.Widgets
             End Set
         End Property
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            DrawBar(e.Graphics, Bevel.Draw(e.Graphics, ClientRectangle), m_Value / 100, m_Start, m_Middle, m_Smooth, True)
+            DrawBar(e.Graphics, Bevel.Draw(e.Graphics, ClientRectangle), m_Value / 100, m_Start, m_Middle, True)
         End Sub
     End Class
 

@@ -215,18 +215,20 @@ Module Program
             Dim period = 1 + Math.Max(0, CLng(Regs(919)))
             While FastFrom + FastLines * period <= t
                 Capt.Add(Math.Round(Rounded(Net(FastFrom + FastLines * period, 1)) / 10 ^ Math.Floor(Math.Log10(Resolution()) + 0.000001)).ToString(Inv))
-                FastBuf.Append(Capt(FastLines)).Append(vbCr)
-                FastLines += 1
-                If FastLines Mod Math.Max(1, Block) = 0 Then Send(FastBuf.ToString()) : FastBuf.Clear()
+                FastLines += 1 : Queue(Capt(FastLines - 1), FastLines)
             End While
         End If
         While DumpAt >= 0 AndAlso DumpAt + DumpLines * CLng(Regs(919)) <= t
             If DumpLines = Capt.Count Then Send(FastBuf.ToString() & "Dms=" & CaptMs & vbCr) : FastBuf.Clear() : DumpAt = -1 : Exit While
-            FastBuf.Append(Capt(DumpLines)).Append(vbCr)
-            DumpLines += 1
-            If DumpLines Mod Math.Max(1, Block) = 0 Then Send(FastBuf.ToString()) : FastBuf.Clear()
+            DumpLines += 1 : Queue(Capt(DumpLines - 1), DumpLines)
         End While
         If QDue >= 0 AndAlso t >= QDue Then QDue = -1 : Send("Q>" & vbCr)
+    End Sub
+
+    ' Line n of a capture or its read-back; each full block of lines is sent at once.
+    Sub Queue(line As String, n As Integer)
+        FastBuf.Append(line).Append(vbCr)
+        If n Mod Math.Max(1, Block) = 0 Then Send(FastBuf.ToString()) : FastBuf.Clear()
     End Sub
 
     ' "<k> <weight>" lines separated by LF between a header and an end line; sensor events are the
