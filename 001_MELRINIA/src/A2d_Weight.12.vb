@@ -6,10 +6,6 @@ Partial Public Class A2d_Weight
 
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Marks screen-shot slots that hold no weight yet.
-    ''' </summary>
-
     Public Function Get_Resolution_Format(ByVal Resolution_Index) As String
         Dim iLen As Integer
         Dim sWork_R As String

@@ -8,12 +8,6 @@ Imports System.Threading
 Partial Public Class A2d_Weight
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' This write command pairs with the R904 block-size read.
-    ''' </summary>
-
-
-
     Private Sub Read_Calib_Parameters_Monitor()
 
         Dim iResponse As Integer

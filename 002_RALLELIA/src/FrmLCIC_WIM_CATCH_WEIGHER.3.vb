@@ -967,8 +967,9 @@ Try_Again:
                                                     Me.MouseMove
 
         ' Taken from the screen: an event passed on from a disabled control may carry its own coordinates.
-        Cursor_X = PointToClient(MousePosition).X
-        Cursor_Y = PointToClient(MousePosition).Y
+        Dim p As Point = PointToClient(MousePosition)
+        Cursor_X = p.X
+        Cursor_Y = p.Y
 
         ' This runs only after a mouse-down on the form. Over the Save button, "Data not changed"
         ' is shown when nothing changed. Moving off the button clears that message.
