@@ -563,7 +563,7 @@ RB125:
     ''' form closing events.
     ''' </summary>
     Public Sub End_Application()
-        m_CommPort?.Close()
+        If Not m_CommPort Is Nothing Then m_CommPort.Close()
         Delay(cSR_Prm20_100)
         Print_Log_A2D_Wgt("End_Application:   ")
         End

@@ -1,4 +1,4 @@
-' Members of A2d_Weight that its other files call and no file held, written from their callers.
+' Members of A2d_Weight that its other files call.
 Partial Public Class A2d_Weight
     Friend fMaximumLoad As Single
     Dim iCalib_NameR(10) As String
@@ -96,8 +96,13 @@ Partial Public Class A2d_Weight
                 s &= Read_Piece()
                 iMs = s.IndexOf("xms=")
             Loop Until (iMs >= 0 AndAlso s.IndexOf(vbCr, iMs) > 0) OrElse Environment.TickCount - t0 > 2000
-            Add_rd(If(iMs < 0, s, s.Substring(0, iMs)))
-            giCard_Timer_value_ms = If(iMs < 0, Continuation_ms, CInt(Val(s.Substring(iMs + 4))))
+            If iMs < 0 Then
+                Add_rd(s)
+                giCard_Timer_value_ms = Continuation_ms
+            Else
+                Add_rd(s.Substring(0, iMs))
+                giCard_Timer_value_ms = CInt(Val(s.Substring(iMs + 4)))
+            End If
             LastIndex = CurIndex - 1
             If LastIndex < 0 Then Throw New ApplicationException("No readings")
         Finally
@@ -119,7 +124,8 @@ Partial Public Class A2d_Weight
         Dim s As String = ""
         Try
             Read_Data_from_Board(iPortBufferSize, s)
-        Catch ex As Exception When ex.Message = "Read Error: Timeout error"
+        Catch ex As Exception
+            If ex.Message <> "Read Error: Timeout error" Then Throw
         End Try
         Return s
     End Function
@@ -171,7 +177,9 @@ Partial Public Class A2d_Weight
                 For Each s In sb.ToString(0, iMs).Split(CChar(vbCr))
                     If IsNumeric2(s) Then v.Add(s)
                 Next
-                Init_Caption_File_Data(Get_Date_Time_string(StartDateTime), Get_Date_Time_string(If(EndDateTime = Nothing, Now, EndDateTime)))
+                Dim dtEnd As DateTime = EndDateTime
+                If dtEnd = Nothing Then dtEnd = Now
+                Init_Caption_File_Data(Get_Date_Time_string(StartDateTime), Get_Date_Time_string(dtEnd))
                 Init_End_File_Data(CSng(Val(sb.ToString(iMs + 4, sb.Length - iMs - 4))) / Math.Max(1, v.Count), v.Count)
                 f = FreeFile()
                 FileOpen(f, Last_RAW_File_data, OpenMode.Output)

@@ -207,7 +207,7 @@ Partial Public Class A2d_Weight
                     btRes3 = System.Windows.Forms.MessageBox.Show("LCIC driver is not installed." + vbCr + vbLf + "In this case you can't use a USB port to communicate LCIC-WIM with PC." + vbCr + vbLf + "Options:" + vbCr + vbLf + "        Visit our site: http://vendor.example to read manual how to install LCIC driver." + vbCr + vbLf + "        Click 'Yes' if you want to use Serial Communicatons Port only." + vbCr + vbLf + "        Click 'No' to terminate the application.", "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
                     If btRes3 = vbNo Then
 
-                        m_CommPort?.Close()
+                        If Not m_CommPort Is Nothing Then m_CommPort.Close()
                         Call End_Application()
 
                     Else

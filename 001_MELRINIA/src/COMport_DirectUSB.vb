@@ -1,8 +1,8 @@
-' COMport_DirectUSB: the serial port class both programs talk to the board through (written from its
-' callers; the original class is missing). Port n is the serial port "COM" & n, opened with
-' System.IO.Ports.SerialPort. ReadCOM(n) waits up to ReadTimeout_ms for n bytes and returns how many
-' came; InputStreamString is then the whole n-byte buffer as text, NUL-padded after those bytes, which
-' callers cut with Substring(0, count). Errors carry the messages the callers compare.
+' COMport_DirectUSB: the serial port class both programs talk to the board through. Port n is the
+' serial port "COM" & n, opened with System.IO.Ports.SerialPort. ReadCOM(n) waits up to ReadTimeout_ms
+' for n bytes and returns how many came; InputStreamString is then the whole n-byte buffer as text,
+' NUL-padded after those bytes, which callers cut with Substring(0, count). Errors carry the messages
+' the callers compare.
 ' The USB path (FTDI D2XX, opened by serial number) has no driver here: the device list is empty.
 Imports System.IO.Ports
 

@@ -1,10 +1,10 @@
-' F_SEL_PRT: the port selection form of both programs (written from its callers; the original form is
-' missing). It finds and remembers the board's port. The last port that answered is kept in
-' LastPort.txt in the working folder (port number, baud rate, RS485 address, one a line) and is taken
-' again at start. When there is none, it is gone, or the caller marked it in COMM_PortsNotLCIC_WIM,
-' the user picks a port in the list (or lets btnUserAction find the port that appears when the board
-' is plugged in) and clicks 'Start'. Ports are the system's COMn ports and files named COMn in the
-' working folder. Scan_RS_485_Address runs the main form's bus scan for an RS485 converter port.
+' F_SEL_PRT: the port selection form of both programs. It finds and remembers the board's port. The
+' last port that answered is kept in LastPort.txt in the working folder (port number, baud rate, RS485
+' address, one a line) and is taken again at start. When there is none, it is gone, or the caller
+' marked it in COMM_PortsNotLCIC_WIM, the user picks a port in the list (or lets btnUserAction find the
+' port that appears when the board is plugged in) and clicks 'Start'. Ports are the system's COMn ports
+' and files named COMn in the working folder. Scan_RS_485_Address runs the main form's bus scan for an
+' RS485 converter port.
 Imports System.IO
 Imports System.Text.RegularExpressions
 
@@ -28,7 +28,8 @@ Public Class F_SEL_PRT
     Private Sub InitializeComponent()
         Text = "Port" : FormBorderStyle = FormBorderStyle.FixedDialog : MaximizeBox = False
         StartPosition = FormStartPosition.CenterScreen : ClientSize = New Size(310, 235)
-        Dim lbl As New Label With {.Text = "Port of the board:", .AutoSize = True, .Location = New Point(10, 10)}
+        Dim lbl As New Label
+        lbl.Text = "Port of the board:" : lbl.AutoSize = True : lbl.Location = New Point(10, 10)
         lstPorts.SetBounds(10, 30, 180, 160)
         cbxBaudRate.SetBounds(200, 30, 100, 21)
         cbxBaudRate.DropDownStyle = ComboBoxStyle.DropDownList
@@ -48,7 +49,8 @@ Public Class F_SEL_PRT
         Next
         For Each s As String In names
             Dim m As Match = Regex.Match(s, "^COM(\d{1,3})$", RegexOptions.IgnoreCase)
-            Dim n As Integer = If(m.Success, CInt(m.Groups(1).Value), 0)
+            Dim n As Integer = 0
+            If m.Success Then n = CInt(m.Groups(1).Value)
             If n >= 1 AndAlso n <= 255 AndAlso Not l.Contains(n) Then l.Add(n)
         Next
         l.Sort()
@@ -73,7 +75,11 @@ Public Class F_SEL_PRT
         PortList = Get_Ports()
         lstPorts.Items.Clear()
         For Each n As Integer In PortList
-            lstPorts.Items.Add(Get_ShortPortName(n) & If(COMM_PortsNotLCIC_WIM(n) = 1, " - no board", ""))
+            If COMM_PortsNotLCIC_WIM(n) = 1 Then
+                lstPorts.Items.Add(Get_ShortPortName(n) & " - no board")
+            Else
+                lstPorts.Items.Add(Get_ShortPortName(n))
+            End If
         Next
         lstPorts.SelectedIndex = PortList.IndexOf(iSelPort)
         btnStart.Enabled = lstPorts.SelectedIndex >= 0
@@ -103,7 +109,8 @@ Public Class F_SEL_PRT
             p = PortList(lstPorts.SelectedIndex)
         End If
         GlobalConsts.iBaudRateCur = CInt(cbxBaudRate.SelectedItem)
-        GlobalConsts.iFirstRS485Address = If(a >= 0 AndAlso a <= 64, a, 0)
+        If a < 0 Or a > 64 Then a = 0
+        GlobalConsts.iFirstRS485Address = a
         GlobalConsts.sShortPortName = Get_ShortPortName(p)
         Return p
     End Function
@@ -150,8 +157,10 @@ Public Class F_SEL_PRT
             Exit Sub
         End If
         btnUserAction.Text = csDisconnected
-        Dim l As List(Of Integer) = Get_Ports()
-        l.RemoveAll(Function(n) PortsWhenDisconnected.Contains(n))
+        Dim l As New List(Of Integer)
+        For Each n As Integer In Get_Ports()
+            If Not PortsWhenDisconnected.Contains(n) Then l.Add(n)
+        Next
         If l.Count = 0 Then
             MessageBox.Show("No new port was found.", Text, MessageBoxButtons.OK)
         Else

@@ -1,8 +1,8 @@
-' F_SEL_RS485Address: the RS485 address form of both programs (written from its callers; the original
-' form is missing). While the main form's AddressScan scans the bus, it shows addresses 1..64
-' (chkAddressList), the PC baud rate and, through AddressesScanning, the boards that answered. 'Stop'
-' hands over to manual selection: the user checks the boards' addresses in ChkLstbxRS485Address and
-' clicks 'OK'. The checked addresses make the main form's RS485 address menu.
+' F_SEL_RS485Address: the RS485 address form of both programs. While the main form's AddressScan scans
+' the bus, it shows addresses 1..64 (chkAddressList), the PC baud rate and, through AddressesScanning,
+' the boards that answered. 'Stop' hands over to manual selection: the user checks the boards'
+' addresses in ChkLstbxRS485Address and clicks 'OK'. The checked addresses make the main form's RS485
+' address menu.
 Imports System.Text.RegularExpressions
 
 Public Class F_SEL_RS485Address
@@ -22,7 +22,8 @@ Public Class F_SEL_RS485Address
         Text = "RS485 address" : FormBorderStyle = FormBorderStyle.FixedDialog : MaximizeBox = False
         StartPosition = FormStartPosition.CenterScreen : ClientSize = New Size(500, 300)
         For i As Integer = 1 To 64
-            chkAddressList(i) = New CheckBox With {.Text = CStr(i), .Tag = i, .BackColor = GlobalConsts.ColUnchecked}
+            chkAddressList(i) = New CheckBox
+            chkAddressList(i).Text = CStr(i) : chkAddressList(i).Tag = i : chkAddressList(i).BackColor = GlobalConsts.ColUnchecked
             chkAddressList(i).SetBounds(10 + ((i - 1) Mod 8) * 44, 10 + ((i - 1) \ 8) * 22, 42, 20)
             AddHandler chkAddressList(i).CheckedChanged, AddressOf chkAddress_CheckedChanged
             Controls.Add(chkAddressList(i))

@@ -36,7 +36,11 @@ Partial Public Class FrmFind_Best_Filters
         PreviewFileName = "P_" & AllDataFileName
         Try
             Write_After_Filters_File(AllDataFileName, 1)
-            Write_After_Filters_File(PreviewFileName, If(n < cMinPoints, 1, (n + 1) \ decimation_size_Max))
+            If n < cMinPoints Then
+                Write_After_Filters_File(PreviewFileName, 1)
+            Else
+                Write_After_Filters_File(PreviewFileName, (n + 1) \ decimation_size_Max)
+            End If
             ShowGraphImmediately_Flag = True
             Run_HisoryGraph()
         Catch ex As Exception
@@ -62,8 +66,9 @@ Partial Public Class FrmFind_Best_Filters
                 If fBase_Filters_Data(j) < fBase_Filters_Data(iLo) Then iLo = j
                 If fBase_Filters_Data(j) > fBase_Filters_Data(iHi) Then iHi = j
             Next
-            For Each j In If(iStep = 1, {i}, {Math.Min(iLo, iHi), Math.Max(iLo, iHi)})
-                PrintLine(f, m & " " & fBase_Filters_Data(j).ToString(sWeight_Format))
+            Dim jMinMax() As Integer = {Math.Min(iLo, iHi), Math.Max(iLo, iHi)}
+            For j = 0 To Math.Min(1, iStep - 1)
+                PrintLine(f, m & " " & fBase_Filters_Data(jMinMax(j)).ToString(sWeight_Format))
                 m += 1
             Next
         Next

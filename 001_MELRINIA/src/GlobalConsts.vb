@@ -1,4 +1,4 @@
-' The program-wide module that the MELRINIA forms share, written from its callers.
+' The program-wide module that the MELRINIA forms share.
 Public Module GlobalConsts
     Public Declare Function GetTickCount Lib "KERNEL32" () As Integer
     Public Declare Function BringWindowToTop Lib "user32" (ByVal hWnd As Integer) As Integer
@@ -142,7 +142,11 @@ Public Module GlobalConsts
 
     Public Sub Do_button_Enabled(ByVal b As Control, ByVal bOn As Boolean)
         b.Enabled = bOn
-        b.BackColor = If(bOn, SystemColors.Control, Color.Gainsboro)
+        If bOn Then
+            b.BackColor = SystemColors.Control
+        Else
+            b.BackColor = Color.Gainsboro
+        End If
     End Sub
 
     Public Sub Do_Enabled_BTN(ByVal b As NineRays.Win.Widgets.MultimediaButton, ByVal bOn As Boolean)

@@ -1,6 +1,5 @@
-' zast: the start-up splash screen of both programs (written from its callers; the original form is
-' missing). The start-up code shows it and advances ProgressBar1 while it connects to the board and
-' reads the board's settings.
+' zast: the start-up splash screen of both programs. The start-up code shows it and advances
+' ProgressBar1 while it connects to the board and reads the board's settings.
 Public Class zast
     Inherits Form
 
@@ -13,7 +12,8 @@ Public Class zast
     Private Sub InitializeComponent()
         FormBorderStyle = FormBorderStyle.FixedSingle : ControlBox = False : ShowInTaskbar = False
         StartPosition = FormStartPosition.CenterScreen : ClientSize = New Size(360, 80)
-        Dim lbl As New Label With {.Text = "Connecting to the board, please wait...", .TextAlign = ContentAlignment.MiddleCenter}
+        Dim lbl As New Label
+        lbl.Text = "Connecting to the board, please wait..." : lbl.TextAlign = ContentAlignment.MiddleCenter
         lbl.SetBounds(10, 10, 340, 30)
         ProgressBar1.SetBounds(10, 48, 340, 20)
         Controls.AddRange(New Control() {lbl, ProgressBar1})

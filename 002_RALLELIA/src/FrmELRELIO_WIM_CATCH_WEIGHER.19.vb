@@ -1,4 +1,4 @@
-' Members of the catch-weigher form that its start-up and main loop call, written from their callers.
+' Members of the catch-weigher form that its start-up and main loop call.
 Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 
     ' Slots of the weight moving-average ring (fExtFTR_WGT holds up to 201).
@@ -49,7 +49,9 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ' Writes parameter 801 (results sent at once) and returns the value the board then reports.
     Public Function Do_GetResultsimmediately(ByVal bOn As Boolean) As Integer
         Dim sResponse As String = ""
-        Write_ELRELIO_WIM4(cW_GetResultsImmediatelly_N & If(bOn, "1", "0") & vbCr, LBLWork, "0", sResponse)
+        Dim sOn As String = "0"
+        If bOn Then sOn = "1"
+        Write_ELRELIO_WIM4(cW_GetResultsImmediatelly_N & sOn & vbCr, LBLWork, "0", sResponse)
         Read_LCIC_WIM("R" & cA_GetResultsImmediatelly_N & vbCr, LBLWork, "0", sResponse, cD_GetResultsImmediatelly_N)
         If IsNumeric2(LBLWork.Text) Then Return CInt(LBLWork.Text)
         Return -1

@@ -72,7 +72,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         DLEDResultWeight.Text = sWgt : sActual_result_weight = sWgt
         Dim iErr As Integer = Get_Result_ErrorCode(fWgt, sT)
         LbLErrorCode.Text = CStr(iErr) : GrErrors.Text = "Error of Box #" & iBoard
-        GrErrors.BackColor = If(iErr = 0, SystemColors.Control, Color.Red)
+        If iErr = 0 Then GrErrors.BackColor = SystemColors.Control Else GrErrors.BackColor = Color.Red
         sPL_MN = Get_Reject_Prefix(fWgt, fMinWeight, fMaxWeight, iRejecting_BRD)
         LstbxHistory.Items.Add(sPL_MN & " " & iBoard & " " & sWgt.PadLeft(10))
         LstbxHistoryWgt.Items.Add(sWgt)
@@ -83,7 +83,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         ' The graph file of the last box belongs to the box before.
         If IO.File.Exists(csGraph_Last_box_file_name) Then IO.File.Delete(csGraph_Last_box_file_name)
         Do_Statistics_TestF_Math(sWgt)
-        If RunStatistics_Test2_Flag Then Do_Statistics_Test2_Math(sWgt)
+        If RunStatistics_Test2_Flag And ChW_sisma_Exist_Flag Then Do_Statistics_Test2_Math(sWgt)
         If LogArr_Timing_Err Is Nothing OrElse LogArr_Timing_Err.Length <= LogArrIndex Then ReDim Preserve LogArr_Timing_Err(LogArrIndex)
         Do_Timing(0, 0)
         Do_TotalSummery()
@@ -99,7 +99,9 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ' from card version 4.02, time on scale; Nothing for no reply or a line of the wrong length.
     Friend Shared Function Get_Timing_Fields(ByVal sLine As String, ByVal fVersion As Single) As String()
         Dim s() As String = sLine.Split(ChrW(13))(0).Trim().Replace(" ", "").Split(ChrW(9))
-        If s.Length <> If(CInt(100 * fVersion) < ciApplStatusAdvanced_Stop, 4, 5) Then Return Nothing
+        Dim iFields As Integer = 5
+        If CInt(100 * fVersion) < ciApplStatusAdvanced_Stop Then iFields = 4
+        If s.Length <> iFields Then Return Nothing
         For Each f As String In s
             If Not IsNumeric2(f) Then Return Nothing
         Next
@@ -111,7 +113,8 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ' or OUT-sensor time (411/413, 415/417); 0 when it keeps them all.
     Private Function Get_Result_ErrorCode(ByVal fWgt As Single, ByVal sT() As String) As Integer
         Dim iIn As Integer = CInt(sT(1)), iOut As Integer = CInt(sT(3))
-        Dim iScale As Single = If(sT.Length > 4, CSng(sT(4)), fMinTimeOnScale)
+        Dim iScale As Single = fMinTimeOnScale
+        If sT.Length > 4 Then iScale = CSng(sT(4))
         If fWgt < fMinWeight Then Return 403
         If fWgt > fMaxWeight Then Return 405
         If iScale < fMinTimeOnScale Then Return 407
@@ -142,13 +145,15 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
             bOk = m_CommPort.ReadCOM(3) > 1 AndAlso m_CommPort.InputStreamString.StartsWith("Z" & vbCr)
         Catch ex As Exception
         End Try
-        lblErrMessage.Text = If(bOk, "", "Manual zero: the board does not answer") : lblErrMessage.Visible = Not bOk : Timer_counter = 40
+        If bOk Then lblErrMessage.Text = "" Else lblErrMessage.Text = "Manual zero: the board does not answer"
+        lblErrMessage.Visible = Not bOk : Timer_counter = 40
     End Sub
 
     ' Requests that wait for the loop in both modes; each pass of Do_mainLoop_Start ends with them.
+    ' Like the queued requests there, they are acted on only once the check at its top has succeeded.
     Private Sub Do_Loop_Requests()
         If Not RunOperate_Flag Then Operate_Set_Up_Flag = False
-        If btnSuspendResume.Text = csResume Then Exit Sub
+        If btnSuspendResume.Text = csResume Or Not ChW_sisma_Exist_Flag Then Exit Sub
         If Flag_ClickStopStatistic Then Flag_ClickStopStatistic = False : ClickStopStatistics()
         If SaveCorrectionFactorToboard_Flag Then SaveCorrectionFactorToboard_Flag = False : SaveCorrectionFactorToboard()
         If FLAG_Save2Board_New_Corr_Factor Then

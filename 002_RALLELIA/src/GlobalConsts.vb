@@ -1,4 +1,4 @@
-' The program-wide module that the catch-weigher forms share, written from its callers.
+' The program-wide module that the catch-weigher forms share.
 Public Module GlobalConsts
 
     Public Master_M_Form As FrmELRELIO_WIM_CATCH_WEIGHER
@@ -166,7 +166,7 @@ Public Module GlobalConsts
         Return s.Length
     End Function
 
-    ' Hiding the task bar is a matter of the window system; this port leaves it as it is.
+    ' Leaves the task bar as the window system shows it, for bHide True or False.
     Public Sub TaskBarHideShow(ByVal bHide As Boolean)
     End Sub
 
@@ -206,8 +206,11 @@ Public Module GlobalConsts
     ' Enables or disables a flat button with the same colours as the Save button.
     Public Sub Do_mm_button_Enabled(ByVal btn As NineRays.Win.Widgets.MultimediaButton, ByVal FT As Boolean)
         btn.Enabled = FT
-        btn.ForeColor = If(FT, Color.Black, Color.LightGray)
-        btn.FaceColor = If(FT, Color.LightSteelBlue, Color.White)
+        If FT Then
+            btn.ForeColor = Color.Black : btn.FaceColor = Color.LightSteelBlue
+        Else
+            btn.ForeColor = Color.LightGray : btn.FaceColor = Color.White
+        End If
     End Sub
 
     ' Steps to the next slower rate of New_Baudrate_Value for a serial (SCI) port; False after the last one or on another port.

@@ -118,9 +118,10 @@ Public Class FastModeTests
         Using h As New BoardHarness("mel-exit")
             Dim f = Start(h)
             h.Answers.Add(Tuple.Create("Are you sure", DialogResult.No))
-            h.Run(Sub() f.MenuExit.PerformClick(), Function() h.Boxes.Any(Function(b) b.Contains("Are you sure")) AndAlso
+            Dim asked = h.Run(Sub() f.MenuExit.PerformClick(), Function() h.Boxes.Any(Function(b) b.Contains("Are you sure")) AndAlso
                 Not Application.OpenForms.Cast(Of Form).Any(Function(x) x.GetType().Name = "MessageBoxForm"), 5000)
             f.m_CommPort.Close()
+            Assert.True(asked, String.Join(" / ", h.Boxes))
             Assert.False(f.IsDisposed)
         End Using
     End Sub

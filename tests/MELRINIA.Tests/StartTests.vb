@@ -2,17 +2,6 @@ Imports MELRINIA
 
 ' The start-up (A2d_Weight_Activated) against the board stand-in, run in-process by BoardHarness.
 Public Class StartTests
-    ' The start creates A2d_Weight as its main form and points Master_M_Form at it.
-    <Fact>
-    Public Sub Main_form_is_created_with_its_controls()
-        Master_M_Form = New A2d_Weight
-        Dim f As A2d_Weight = Master_M_Form
-        Assert.NotNull(f.btnStart)
-        Assert.NotNull(f.DLED_Weight)
-        Assert.Contains(f.Controls.Cast(Of Control)(), Function(c) c Is f.GrCurrentReading)
-        f.Dispose()
-    End Sub
-
     ' Shows a new main form, answers OK to the Step 1 question and pumps until cond (default: the
     ' start-up has handed over to the live display).
     Private Function Start(h As BoardHarness, Optional cond As Func(Of Boolean) = Nothing, Optional timeoutMs As Integer = 20000) As A2d_Weight

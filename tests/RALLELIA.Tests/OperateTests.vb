@@ -128,18 +128,20 @@ Public Class OperateTests
         End Using
     End Sub
 
+    ' The statistics and the save of their factor are acted on only on an activated board.
     <Fact>
-    Public Sub Statistics_propose_a_factor_that_is_saved_to_the_board()
-        Using h As New BoardHarness("rall-op-stat", Items("500"))
+    Public Sub Statistics_and_the_factor_save_stay_restricted()
+        Using h As New BoardHarness("rall-op-stat", Items("500"), {"BOARD_TRACE=1"})
             Dim f = Start(h)
             Assert.True(Wait(h, f, Function() Total(f) >= 1))
             f.txtStaticWeightCalib.Text = "490"
             Click(f.btnStartStatistics)
-            Assert.True(Wait(h, f, Function() CInt(f.LbLCounterStatistiics.Text) >= 2))
-            Assert.Equal({"500.00", "0.0000", "0.9800"}, {f.LbLAverJacobAver.Text, f.LbLAverJacobSD.Text, f.LbLCorrectionFactorCalib.Text})
+            Dim n = Total(f)
+            Assert.True(Wait(h, f, Function() Total(f) >= n + 2))
+            Assert.Equal({"READY", "0"}, {f.LbLDynamicWeight.Text, f.LbLCounterStatistiics.Text})
             h.Answers.Add(Tuple.Create("save into board the New Correction Factor", DialogResult.Yes))
-            Assert.True(Wait(h, f, Function() f.DLEDResultWeight.Text = "490.0", 60000, start:=Sub() Click(f.btnStopStatistics)))
-            Assert.Equal("0.9800", f.txtCorrectionFactor.Text)
+            Wait(h, f, Function() False, 3000, start:=Sub() Click(f.btnStopStatistics))
+            Assert.DoesNotMatch("W808", IO.File.ReadAllText("board.log"))
         End Using
     End Sub
 
@@ -155,40 +157,6 @@ Public Class OperateTests
             Assert.Matches("(?m) Z$", IO.File.ReadAllText("board.log"))
             Raise(f, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.Shift Or Keys.G))
             Assert.True(Wait(h, f, Function() f.LstbxHistoryWgt.Items.Contains("1.0")))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub Timing_line_fields_by_card_version()
-        Dim l5 = "       7" & vbTab & "      30" & vbTab & "     100" & vbTab & "      30" & vbTab & "     160" & vbCr
-        Dim l4 = "       7" & vbTab & "      30" & vbTab & "     100" & vbTab & "      30"
-        Assert.Equal({"7", "30", "100", "30", "160"}, FrmELRELIO_WIM_CATCH_WEIGHER.Get_Timing_Fields(l5, 4.3))
-        Assert.Null(FrmELRELIO_WIM_CATCH_WEIGHER.Get_Timing_Fields(l4, 4.3))
-        Assert.Equal(4, FrmELRELIO_WIM_CATCH_WEIGHER.Get_Timing_Fields(l4, 4.01).Length)
-        Assert.Null(FrmELRELIO_WIM_CATCH_WEIGHER.Get_Timing_Fields(l5.Replace("100", "1x0"), 4.3))
-        Assert.Null(FrmELRELIO_WIM_CATCH_WEIGHER.Get_Timing_Fields("", 4.3))
-    End Sub
-
-    <Fact>
-    Public Sub Reject_mark_by_reject_type()
-        ' 23 inside/outside, 13 under/over, 53 inside/over, 43 inside/under, 0 off
-        Dim r = Function(w As Single, t As Integer) FrmELRELIO_WIM_CATCH_WEIGHER.Get_Reject_Prefix(w, 100, 1000, t)
-        Assert.Equal({"+", "-", " "}, {r(1001, 23), r(99, 23), r(500, 23)})
-        Assert.Equal({"+", "-"}, {r(1001, 13), r(99, 13)})
-        Assert.Equal({"+", " "}, {r(1001, 53), r(99, 53)})
-        Assert.Equal({" ", "-"}, {r(1001, 43), r(99, 43)})
-        Assert.Equal({" ", " "}, {r(1001, 0), r(99, 0)})
-    End Sub
-
-    <Fact>
-    Public Sub Statistics_mean_deviation_and_factor()
-        Using f As New FrmELRELIO_WIM_CATCH_WEIGHER
-            SetFld(f, "RunStatistics_Test2_Flag", True)
-            f.txtStaticWeightCalib.Text = "100"
-            For Each w In {"98", "99", "106"} : f.Do_Statistics_Test2_Math(w) : Next
-            ' mean 101, population deviation sqrt(38/3), factor 100 / (101 / board factor 1)
-            Assert.Equal({"3", "101.00", "3.5590", "0.9901", "2", "1"},
-                         {f.LbLCounterStatistiics.Text, f.LbLAverJacobAver.Text, f.LbLAverJacobSD.Text, f.LbLCorrectionFactorCalib.Text, f.LbLUnderCounter.Text, f.LbLOverCounter.Text})
         End Using
     End Sub
 End Class

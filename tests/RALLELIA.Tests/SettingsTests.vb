@@ -214,7 +214,8 @@ Public Class SettingsTests
             Key(f, Keys.Control Or Keys.B) : Key(f, Keys.Control Or Keys.B)
             Assert.Equal("Baudrate =115200", tip.GetToolTip(f.GrPortName))
             Dim v = f.txtINITbaseREADINGsize.Visible
-            Key(f, Keys.Control Or Keys.D) : Key(f, Keys.Control Or Keys.T) : Key(f, Keys.Control Or Keys.G) : Key(f, Keys.Control Or Keys.P)
+            SetFld(f, "iG", 5)
+            Key(f, Keys.Control Or Keys.D) : Key(f, Keys.Control Or Keys.G) : Key(f, Keys.Control Or Keys.P)
             Assert.Equal({CStr(Not v), "True", "0"}, {CStr(f.txtINITbaseREADINGsize.Visible), CStr(Fld(f, "G_Flag")), CStr(Fld(f, "iG"))})
             Key(f, Keys.Control Or Keys.Shift Or Keys.G)
             Assert.True(CBool(Fld(f, "Flag_Logg_Simulation_Result")))
