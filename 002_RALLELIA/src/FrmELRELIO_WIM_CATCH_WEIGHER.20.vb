@@ -83,7 +83,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         ' The graph file of the last box belongs to the box before.
         If IO.File.Exists(csGraph_Last_box_file_name) Then IO.File.Delete(csGraph_Last_box_file_name)
         Do_Statistics_TestF_Math(sWgt)
-        If RunStatistics_Test2_Flag And ChW_sisma_Exist_Flag Then Do_Statistics_Test2_Math(sWgt)
+        If RunStatistics_Test2_Flag AndAlso ChW_sisma_Exist_Flag Then Do_Statistics_Test2_Math(sWgt)
         If LogArr_Timing_Err Is Nothing OrElse LogArr_Timing_Err.Length <= LogArrIndex Then ReDim Preserve LogArr_Timing_Err(LogArrIndex)
         Do_Timing(0, 0)
         Do_TotalSummery()
@@ -97,7 +97,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 
     ' The fields of a timing line: result counter, IN-sensor, between-sensors and OUT-sensor ms and,
     ' from card version 4.02, time on scale; Nothing for no reply or a line of the wrong length.
-    Friend Shared Function Get_Timing_Fields(ByVal sLine As String, ByVal fVersion As Single) As String()
+    Private Shared Function Get_Timing_Fields(ByVal sLine As String, ByVal fVersion As Single) As String()
         Dim s() As String = sLine.Split(ChrW(13))(0).Trim().Replace(" ", "").Split(ChrW(9))
         Dim iFields As Integer = 5
         If CInt(100 * fVersion) < ciApplStatusAdvanced_Stop Then iFields = 4
@@ -129,7 +129,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ' The reject decision: "+" over the max. weight, "-" under the min. weight when the board's reject
     ' type sends that case to an output (23 inside/outside, 13 under/over, 53 inside/over, 43
     ' inside/under); " " otherwise, and with rejecting off (0).
-    Friend Shared Function Get_Reject_Prefix(ByVal fWgt As Single, ByVal fMin As Single, ByVal fMax As Single, ByVal iType As Integer) As String
+    Private Shared Function Get_Reject_Prefix(ByVal fWgt As Single, ByVal fMin As Single, ByVal fMax As Single, ByVal iType As Integer) As String
         If fWgt > fMax AndAlso (iType = RJT_IN_OUT OrElse iType = RJT_UNDER_OVER OrElse iType = RJT_IN_OVER) Then Return "+"
         If fWgt < fMin AndAlso (iType = RJT_IN_OUT OrElse iType = RJT_UNDER_OVER OrElse iType = RJT_IN_UNDER) Then Return "-"
         Return " "
@@ -153,7 +153,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ' Like the queued requests there, they are acted on only once the check at its top has succeeded.
     Private Sub Do_Loop_Requests()
         If Not RunOperate_Flag Then Operate_Set_Up_Flag = False
-        If btnSuspendResume.Text = csResume Or Not ChW_sisma_Exist_Flag Then Exit Sub
+        If btnSuspendResume.Text = csResume OrElse Not ChW_sisma_Exist_Flag Then Exit Sub
         If Flag_ClickStopStatistic Then Flag_ClickStopStatistic = False : ClickStopStatistics()
         If SaveCorrectionFactorToboard_Flag Then SaveCorrectionFactorToboard_Flag = False : SaveCorrectionFactorToboard()
         If FLAG_Save2Board_New_Corr_Factor Then
