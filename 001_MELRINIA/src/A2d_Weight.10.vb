@@ -172,7 +172,7 @@ Loop_1:
             Exit Sub
         End If
 
-        If CInt(sCommandNumber) > 10 Then
+        If CInt(sCommandNumber) >= 10 Then
             mm = 2
             mm = sCommandNumber.Length
         Else
@@ -183,7 +183,7 @@ Loop_1:
             ' The expected reply length grows with the number of digits in the command number.
             If Get_Response_From_LCIC(R_command, 25 + mm, sResponse) Then
                 start_prm_index = sResponse.Length
-                If sResponse.Substring(0, mm) = sCommandNumber Then
+                If sResponse.Substring(0, mm) = sCommandNumber AndAlso sResponse.LastIndexOf(Cr) > mm Then
                     end_prm_index = sResponse.LastIndexOf(Cr)
                     ' The reply is the command number, one separator character, the value and then
                     ' Cr. For "20=50.0" & Cr, mm = 2 and the last Cr is at 7, so Substring(3, 4)
@@ -252,7 +252,7 @@ Loop_1:
         Dim Com_nr As Integer
         Dim start_prm_index, end_prm_index, end_e_index, start_prm, mm, i As Integer
         Dim aResponse(15) As String
-        If R_command_number > 10 Then
+        If R_command_number >= 10 Then
             mm = R_command_number.Length
         Else
             mm = 1
@@ -459,7 +459,7 @@ Loop_1:
             ProgressBar_0.Visible = False
         Else
             ProgressBar_0.Value = ProgressBar_0.Value + add_x
-            ProgressBar0.Refresh()
+            ProgressBar_0.Refresh()
         End If
         If F_SEL_PRT.ProgressBar1.Value + add_x > F_SEL_PRT.ProgressBar1.Maximum Then
             F_SEL_PRT.ProgressBar1.Value = F_SEL_PRT.ProgressBar1.Maximum
@@ -643,6 +643,9 @@ Loop_1:
             End If
         Else
             SpikeCounter = 0
+            MaxStartSpike = NewValue
+            MinStartSpike = NewValue
+            StartSpikeSum = 0
         End If
     End Sub
     Private Function Get_Value_after_SpikeFilter(ByVal New_Value As Single) As Boolean
@@ -723,6 +726,7 @@ Loop_1:
         For i = 1 To 4
             ' Outputs 1 to 4 fill OutputMode(1) to OutputMode(4), so the array needs at least 5
             ' elements. Index 0 is unused.
+            LBLWork.Text = D_OutputMode(i)
             Read_LCIC_WIM(R_OutputMode(i), LBLWork, "0", sOutputMode, D_OutputMode(i))
             ' A reply of 0 means mode 0. Anything else, including a default shown after a failed
             ' read, becomes 1.
