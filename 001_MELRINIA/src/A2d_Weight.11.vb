@@ -18,6 +18,7 @@ Partial Public Class A2d_Weight
         If OutputXold = OutputX AndAlso OutputYold = OutputY Then Exit Sub
         Outputcounter = Outputcounter + 1
 
+        Dim wasDefined As Boolean = Setpoint_is_defined_Flag(1)
         Setpoint_is_defined_Flag(1) = False
         For c = 1 To 4
             If OutputX > OutputRight(c) Then Continue For
@@ -25,6 +26,7 @@ Partial Public Class A2d_Weight
             If OutputY > OutputBottom(c) Then Continue For
             If OutputY < OutputTop(c) Then Continue For
             If Setpoint_is_defined_Flag(c) Then Continue For
+            If wasDefined Then Setpoint_is_defined_Flag(1) = True : Exit For
             ' The current message is pushed so it can be popped back later.
             If Not LbLErrorMessage.Text = "" Then Send_To_Stack_Push_ErrMsg(LbLErrorMessage.Text)
             ' LastErrorMsg is saved only when the text differs, so hovering again cannot overwrite
@@ -143,7 +145,7 @@ Partial Public Class A2d_Weight
         ' Dividing by 10 and multiplying back rounds to a multiple of 10; e.g. 352 becomes 350.
         MaxAutoStop = MaxAutoStop / 10
         MaxAutoStop *= 10
-        iMaxAutoStop = 10
+        iMaxAutoStop = MaxAutoStop
 
     End Sub
 

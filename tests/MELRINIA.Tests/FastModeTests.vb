@@ -106,6 +106,11 @@ Public Class FastModeTests
             Assert.Equal("Value out of range [1, 150000 ]", f.LbLErrorMessage.Text)
             f.txtTimeThreshold.Text = "4"
             Raise(f.txtTimeThreshold, "OnLostFocus", EventArgs.Empty)
+            ' A slower rate allows a longer capture: at the slowest, 4396 readings/s, up to 40 s.
+            f.CbxEffectiveRate.SelectedIndex = f.CbxEffectiveRate.Items.Count - 1
+            f.txtAutoStopTime.Text = "41"
+            Assert.Equal("Invalid Data: number out of range [1 - 40]", f.LbLErrorMessage.Text)
+            f.txtAutoStopTime.Text = "8"
             f.m_CommPort.Close()
             Dim pc = IO.File.ReadAllText("PC-Parameters.txt")
             Assert.Contains("Auto Stop After (sec), 8", pc)
