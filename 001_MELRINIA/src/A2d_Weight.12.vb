@@ -449,18 +449,19 @@ Partial Public Class A2d_Weight
 
         Get_Flag_Version_APPL = False
         Init_Version_APPL()
-        ' Assigning the Double to an Integer rounds to the nearest whole number, with a tie going
-        ' to the even one, instead of truncating. So 3116 gives index 3 and passes against 3116,
-        ' but 3600 gives index 4 and fails against 4310. Versions from about 8500 up round to
-        ' index 9, which is past the nine entries and throws.
-        iInd = 0.001 * iCard_version__EX
+        ' Integer division takes the thousand band, so 3116 and 3600 both give index 3 and are
+        ' checked against 3116. Versions of 9000 and up are checked against the last entry.
+        iInd = iCard_version__EX \ 1000
+        If iInd > iVersion_APPL_size - 1 Then
+            iInd = iVersion_APPL_size - 1
+        End If
         If iCard_version__EX >= iVersion_APPL(iInd) Then
             Get_Flag_Version_APPL = True
         End If
     End Function 'Public Function Get_Flag_Version_APPL(ByVal iCard_version__EX As Integer) As Boolean
 
     Public Sub Set_AutoFontSize(ByRef LBLControl As Control)
-        Dim Xfont As Font
+        Dim Xfont As Font = Nothing
         Dim fname As String
         Dim fsize As Single
 
@@ -481,12 +482,14 @@ Partial Public Class A2d_Weight
             ' no wider than the target; 5 points is the floor. LBLWork's text and font change as a
             ' side effect.
             Do
+                Dim oldFont As Font = Xfont
                 Xfont = New Font(fname, fsize, fstyle, GraphicsUnit.Point, CType(177, Byte))
                 LBLWork.Font = Xfont
+                If oldFont IsNot Nothing Then oldFont.Dispose()
                 If LBLWork.Width <= LBLControl.Width Then Exit Do
                 If fsize > 5 Then
                     fsize = fsize - 1
-                Else : Stop
+                Else
                     Exit Do
                 End If
             Loop
@@ -667,8 +670,11 @@ Partial Public Class A2d_Weight
                     ' one 1000-tick window.
                     If iTickCount < 450 Then
                         FileOpen(FRnum, csSend_Filters_To_Board, OpenMode.Input, OpenAccess.Default, OpenShare.Default)
-                        s_work = LineInput(FRnum)
-                        FileClose(FRnum)
+                        Try
+                            s_work = LineInput(FRnum)
+                        Finally
+                            FileClose(FRnum)
+                        End Try
                         Exit Do
                     Else
                         Application.DoEvents()
