@@ -26,6 +26,7 @@ Partial Public Class A2d_Weight
 
         Try
             Dim fNewValue As Single
+            Dim bWasChanged As Boolean = sender.backcolor.Equals(System.Drawing.Color.LightGray)
 
             If txt_Test(sender, Min, max) Then
                 fNewValue = Convert.ToSingle(sender.text)
@@ -34,13 +35,17 @@ Partial Public Class A2d_Weight
                     ' uses to force a read-back.
                     sender.backcolor = System.Drawing.Color.LightGray
                     Data1_are_changed_Flag = True
-                    SaveToBoardCounter = SaveToBoardCounter + 1
-                    ProgressBar_max = ProgressBar_max + 10
+                    If Not bWasChanged Then
+                        SaveToBoardCounter = SaveToBoardCounter + 1
+                        ProgressBar_max = ProgressBar_max + 10
+                    End If
                 Else
                     Data1_are_changed_Flag = False
                     sender.backcolor = System.Drawing.Color.White
-                    SaveToBoardCounter = SaveToBoardCounter - 1
-                    ProgressBar_max = ProgressBar_max - 10
+                    If bWasChanged Then
+                        SaveToBoardCounter = SaveToBoardCounter - 1
+                        ProgressBar_max = ProgressBar_max - 10
+                    End If
                 End If
                 ' With type 1 the error-message early exit is skipped, so the save button is
                 ' recomputed from the box colours.
@@ -188,7 +193,7 @@ Partial Public Class A2d_Weight
 
         BlockSize_SIM = CInt(fBlockSize)
 
-        If Not Do_update_Block_size() Then Stop
+        If Not Do_update_Block_size() Then Add_to_ErrorLogFileName(sModule & " Save2Board_FBF_Parameters: Do_update_Block_size failed")
     End Sub
     Public Sub Read_FBF_Parameters()
         Read_LCIC_WIM_TXTBOX(cA_BlockSize, txtBlockSize, fBlockSize, "0" & vbCr, "0")
@@ -530,7 +535,6 @@ Partial Public Class A2d_Weight
             sMain = "SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths\Hisgraph.exe"
             Key = Registry.LocalMachine.OpenSubKey(sMain)
             If Key Is Nothing Then
-                Key.Close()
                 bFileFoundFlag = False
                 Exit Function
             End If
@@ -553,6 +557,8 @@ Partial Public Class A2d_Weight
             End If
         Catch ex As Exception
             Is_HisGraph_Installed = False
+        Finally
+            If Key IsNot Nothing Then Key.Close()
         End Try
 
     End Function
