@@ -150,7 +150,8 @@ SSS0:
             End If
         Catch ex
             sText = ""
-            Stop
+            FileClose(New Integer() {iFnumLog})
+            Add_to_ErrorLogFileName("Read_File_StartDateTime_txt() ex = " & ex.Message)
         End Try
 
         Return sText
