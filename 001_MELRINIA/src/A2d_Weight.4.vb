@@ -54,9 +54,12 @@ Partial Public Class A2d_Weight
         Dim lReadTickCount As Integer
           
         ' Activated fires every time the form regains focus, including after each message box
-        ' closes. The flag is set further down, so the setup below runs once and later activations
-        ' return here.
-        If Activated_form_Flag = True Then Exit Sub  '  Is the second time. Ignore it!
+        ' closes. bSetupStarted is set right away, so the setup below runs once and activations
+        ' while it shows a message box return here. The flag is set further down, once the
+        ' initial values are loaded.
+        Static bSetupStarted As Boolean
+        If Activated_form_Flag = True Or bSetupStarted Then Exit Sub  '  Is the second time. Ignore it!
+        bSetupStarted = True
 
 
         Call Check_if_exists_Monitor()
@@ -598,11 +601,11 @@ Partial Public Class A2d_Weight
 
             LastPath = saveFileDialog1.FileName
 
-            ' Any dot anywhere in the full path, including in a folder name, counts as an
+            ' Only a dot after the last backslash, in the file name itself, counts as an
             ' extension here.
             slash_pos = LastPath.LastIndexOf(".")
 
-            If slash_pos < 0 Then
+            If slash_pos <= LastPath.LastIndexOf("\") Then
                 LastPath = LastPath + ".txt"
             End If
 
