@@ -88,6 +88,7 @@ Partial Public Class A2d_Weight
             For I = 1 To 255
                 sTmp = sTmp + "0"
             Next
+            iStrLen = sTmp.Length
             GetWindowsDirectory(sTmp, iStrLen)
 
             I = sTmp.IndexOf(Chr(0))
@@ -335,7 +336,7 @@ AAA:
                     ' numeric, so the result is 190.
                     fCard_version = 0.19
                     sString = sString.Replace(".", "")
-                    sString = sString.Substring(0, 4)
+                    sString = sString.Substring(0, Math.Min(4, sString.Length))
                     If IsNumeric2(sString) Then
                         iCard_version_EX = CInt(sString)
                     Else
