@@ -97,7 +97,7 @@ Partial Public Class A2d_Weight
             ' Example: if the marker is found at index 40, the count goes to 40 + 18 + 256 = 314.
             ' String index i maps to file position 256 + i, and 18 is the marker's length, so this
             ' is the first byte after ", ".
-            FilePut(i_Filehanle, NumberOf_Wgt.ToString, tmpLenght, False)
+            If tmpLenght >= 18 + 256 Then FilePut(i_Filehanle, NumberOf_Wgt.ToString, tmpLenght, False)
             FileClose(i_Filehanle)
 
         Catch ex As Exception
@@ -308,7 +308,7 @@ Partial Public Class A2d_Weight
                 Else
                     FileClose(iFileNum1)
                     SaveConfigDefault()
-                    Continue While
+                    If File.Exists(PC_Parameters_txt) Then Continue While
                 End If
             Catch ex As Exception
                 If Is_file_busy_By_other_Appl(ex, iFileNum1, PC_Parameters_txt) Then
@@ -411,10 +411,10 @@ Partial Public Class A2d_Weight
         While True
             Try
                 b += 1
-                ' The min-weight boxes are not validated above. A non-numeric entry throws here,
-                ' and unless the file is busy the catch writes the defaults instead.
-                fIN_Threshold = txtMinWgtIN.Text
-                fOUT_Threshold2 = txtMinWgtOUT.Text
+                ' The min-weight boxes are not validated above. A non-numeric entry is skipped
+                ' here and the previous value is kept.
+                If IsNumeric2(txtMinWgtIN.Text) Then fIN_Threshold = txtMinWgtIN.Text
+                If IsNumeric2(txtMinWgtOUT.Text) Then fOUT_Threshold2 = txtMinWgtOUT.Text
                 fTimeThreshold = txtTimeThreshold.Text
                 ' The fields are updated before the write, so they hold the new values even if
                 ' writing fails.
