@@ -387,7 +387,7 @@ Partial Public Class A2d_Weight
 
         nOK_Add_Space = sAnswer.IndexOf("OK")
         If nOK_Add_Space > nAnswerAddressLen Then
-            sAnswer = sAnswer.Substring(nAnswerAddressLen + 1, nOK_Add_Space - nAnswerAddressLen - 2)
+            sAnswer = sAnswer.Substring(nAnswerAddressLen + 1, Math.Max(0, nOK_Add_Space - nAnswerAddressLen - 2))
             If IsNumeric2(sAnswer) Then
                 txtControl.Text = Convert.ToSingle(sAnswer).ToString(sResponseFormat)
             Else
@@ -553,6 +553,7 @@ Partial Public Class A2d_Weight
             End If
         Catch ex As Exception
             Add_to_ErrorLogFileName(sModule & "Sub  WarningBeforeExit()   ex(1) =" & ex.Message)
+            Return dlgResult = DialogResult.Yes
         End Try
 
     End Function
