@@ -120,6 +120,8 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         Txt_box_Changed(txtDurationOutOfRange, fDurationOutOfRange_min, fDurationOutOfRange_Max, fDurationOutOfRange)
         Txt_box_Changed(txtDelayInRange, fDelayInRange_min, fDelayInRange_Max, fDelayInRange)
         Txt_box_Changed(txtDelayOutOfRange, fDelayOutOfRange_min, fDelayOutOfRange_Max, fDelayOutOfRange)
+        Return txtDurationInRange.BackColor.Equals(Color.Yellow) OrElse txtDurationOutOfRange.BackColor.Equals(Color.Yellow) _
+            OrElse txtDelayInRange.BackColor.Equals(Color.Yellow) OrElse txtDelayOutOfRange.BackColor.Equals(Color.Yellow)
     End Function
     Private Function Are_RejectData_Invalid_old() As Boolean
         Dim ctrl As Control
