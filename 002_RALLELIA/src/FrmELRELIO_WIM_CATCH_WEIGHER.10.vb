@@ -381,7 +381,7 @@ try_W_again:
                     Else
                         GoTo No_cr
                     End If
-                    sR1 = S2.Trim() ' 1st replacing double spaces with single space:
+                    S2 = S2.Trim() ' 1st replacing double spaces with single space:
 ' One Replace pass only halves runs of spaces, so it repeats. Four spaces become two, then one.
 NextTrim:           i = S2.IndexOf("  ") : If i >= 0 Then S2 = S2.Replace("  ", " ") : GoTo NextTrim
                     ' Single spaces become tabs so Do_Statistics_Test_Math gets tab-separated
@@ -424,6 +424,7 @@ No_cr:      Application.DoEvents()
         Txt_box_Changed(sender, fCorrectionFactor_min, fCorrectionFactor_Max, fCorrectionFactor)
     End Sub
 
+    Private sManualStaticWeightCaption As String = ""
     ''' <summary>
     ''' The first click makes the weight editable and relabels the button. A click while it reads
     ''' "Confirm" locks the weight again.
@@ -432,8 +433,10 @@ No_cr:      Application.DoEvents()
         If btnManualStaticWeight.Text = "Confirm" Then
             ManualStaticWeight_flag = False
             txtStaticWeight.ReadOnly = True
+            btnManualStaticWeight.Text = sManualStaticWeightCaption
             Exit Sub
         End If
+        sManualStaticWeightCaption = btnManualStaticWeight.Text
         btnManualStaticWeight.Text = "Confirm" : ManualStaticWeight_flag = True
         txtStaticWeight.ReadOnly = False : btnRunCalibProcess.Enabled = True
         ' The start time is set to 2 for the same reason as the 1 used after averaging: the

@@ -62,6 +62,18 @@ Public Class SettingsTests
         End Using
     End Sub
 
+    ' Manual makes the static weight editable and Confirm locks it; Manual unlocks it again.
+    <Fact>
+    Public Sub Manual_static_weight_is_locked_by_Confirm_and_editable_again()
+        Using h As New BoardHarness("rall-set-static")
+            Dim f = Start(h, stopped:=True)
+            Click(f.btnManualStaticWeight) : Click(f.btnManualStaticWeight)
+            Assert.True(f.txtStaticWeight.ReadOnly)
+            Click(f.btnManualStaticWeight)
+            Assert.Equal({"Confirm", "False"}, {f.btnManualStaticWeight.Text, CStr(f.txtStaticWeight.ReadOnly)})
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Options_are_marked_where_they_differ_from_the_board()
         Using h As New BoardHarness("rall-set-options")
