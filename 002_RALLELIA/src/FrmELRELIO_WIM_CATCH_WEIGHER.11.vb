@@ -421,7 +421,6 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
                 LbLGeneralInfo.Text = ""
 
             Case 103
-                Stop
             Case Else
                 Do_View_Only_In_OperateParameters_Tab(False)
                 LbLOperator_parameters_Info.Text = LbLGeneralInfo_Text + LbLGeneralInfo_Text_EndOperate
