@@ -11,8 +11,8 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 
     ''' <summary>
     ''' Handles one tab-separated result line. The weight is the third field, so the line must have
-    ''' at least three fields or the index below throws. The counter grows even when that field is
-    ''' not numeric, so the running average then divides by a count that includes skipped results.
+    ''' at least three fields or the index below throws. The counter is taken back when that field is
+    ''' not numeric, so skipped results are not counted in the running average.
     ''' </summary>
     Public Sub Do_Statistics_Test_Math(ByVal sRRR As String)
 
@@ -84,6 +84,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 
             fStdevAverJacob = System.Math.Sqrt(fAverJacobSum2)
         Else
+            iCounterStatmath -= 1
         End If
 
         If iCounterStatmath <= 1 Then
@@ -372,6 +373,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 
             fStdevAverJacob = System.Math.Sqrt(fAverJacobSum2)
         Else
+            iCounterStatmath2 -= 1
         End If
 
         If iCounterStatmath2 <= 1 Then
