@@ -235,7 +235,7 @@ Get_Timing_End:
 
     Public Function Is_HisGraph_Installed() As Boolean
         Dim sKey As String
-        Dim key As Microsoft.Win32.RegistryKey
+        Dim key As Microsoft.Win32.RegistryKey = Nothing
 
         Is_HisGraph_Installed = False
         Dim sModule As String
@@ -267,6 +267,8 @@ Get_Timing_End:
             End If
         Catch ex As Exception
             Is_HisGraph_Installed = False
+        Finally
+            If key IsNot Nothing Then key.Close()
         End Try
     End Function
 
