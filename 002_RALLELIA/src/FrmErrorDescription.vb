@@ -98,6 +98,7 @@ Public Class FrmErrorDescription
         sMin_Relevant_Time_on_Scale = sMin_Relevant_Time_on_Scale.Replace(":", "")
         sMax_Relevant_Time_on_Scale = sMax_Relevant_Time_on_Scale.Replace(":", "")
         sSensorTimeout = sSensorTimeout.Replace(":", "")
+        sMaxGap_time = sMaxGap_time.Replace(":", "")
 
         ' This must run after the quoted, colon-free names are built, because the start texts
         ' embed them.
@@ -156,6 +157,8 @@ Public Class FrmErrorDescription
         ' for 423.
         If sActual_result_weight <> "" Then
             sLeftParamValue = " = " + CStr(sActual_result_weight)
+        Else
+            sLeftParamValue = ""
         End If
 
         sRightParamValue = " = " + sMax_Auto_Zero_limit
