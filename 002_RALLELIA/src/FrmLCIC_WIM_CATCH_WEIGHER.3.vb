@@ -65,9 +65,9 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         If i >= 0 Then
             sDefID = R_command.Substring(1, i - 1)
         End If
-        ' IDs up to 10 are matched on one character only. Larger IDs are matched on their full
+        ' IDs below 10 are matched on one character only. IDs from 10 up are matched on their full
         ' length, so "23" gives ix10 = 2.
-        If CType(sDefID, Integer) > 10 Then
+        If CType(sDefID, Integer) >= 10 Then
             ix10 = 2
             ix10 = sDefID.Length
 
@@ -87,7 +87,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 
             ' The value lies between the CR after the ID and the last CR. For "23" & vbCr & "1.5"
             ' & vbCr, ix10 = 2 and the last CR is at 6, so Substring(3, 3) gives "1.5".
-            If sResponse.Substring(0, ix10) = sDefID Then
+            If sResponse.Substring(0, ix10) = sDefID AndAlso sResponse.LastIndexOf(vbCr) > ix10 Then
 
                 iNextpos = sResponse.LastIndexOf(vbCr)
                 Dim sResponse_out As String = sResponse.Substring(ix10 + 1, iNextpos - 1 - ix10)
@@ -295,6 +295,7 @@ Try_Again:
 
             Catch ex As Exception
 
+                m_CommPort.Close()
                 Return False
 
             End Try
