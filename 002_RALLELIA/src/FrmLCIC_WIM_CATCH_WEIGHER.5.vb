@@ -108,7 +108,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
             i_AutoZeroAct = 1
         End If
         txt_AutoZeroAct = i_AutoZeroAct
-        If LBLWork.Text = "1" Then
+        If i_AutoZeroAct = 1 Then
             chkAutoZeroAct.CheckState = CheckState.Checked
             chkAutoZeroAct.ForeColor = LBLWork.ForeColor
         Else
@@ -290,7 +290,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 		
 		f_AutoZeroMin_Min = -fMaximumLoad
 		
-        toolTip1.SetToolTip(DLED_CurWgt, "Weight Resolution = " & GlobalConsts.ResolutionCalib(giResolIndex) & Chr(10) & Chr(13) & "Max. Applied Capacity = " & fMaximumLoad.ToString(gsCurResolutionFormat))
+        toolTip1.SetToolTip(DLED_CurWgt, "Weight Resolution = " & LbLResolution.Text & Chr(10) & Chr(13) & "Max. Applied Capacity = " & fMaximumLoad.ToString(gsCurResolutionFormat))
     End Sub
     Private Sub Read_CAW_Parameters()
         zast.ProgressBar1.Value = 0
@@ -327,13 +327,13 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
                     rbBoardReject = rbInside_Outside
                 Case RJT_UNDER_OVER:
                     rbUnder_Over.Checked = True
-                    rbBoardReject = rbInside_Outside
+                    rbBoardReject = rbUnder_Over
                 Case RJT_IN_OVER:
                     rbInside_Over.Checked = True
-                    rbBoardReject = rbInside_Outside
+                    rbBoardReject = rbInside_Over
                 Case RJT_IN_UNDER
                     rbInside_Under.Checked = True
-                    rbBoardReject = rbInside_Outside
+                    rbBoardReject = rbInside_Under
             End Select
         Else
             iRejecting_BRD = 0
@@ -359,7 +359,9 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
                 Me.ChkZeroUponSensorIN.Checked = False
             End If
         Else
-            System.Diagnostics.Debugger.Break()
+            If System.Diagnostics.Debugger.IsAttached Then
+                System.Diagnostics.Debugger.Break()
+            End If
         End If
         Call Read_LCIC_WIM_TXTBOX(Me.cASensorMinTime, txtSensorMinTime, iSensorMinTime, "10", "0")
         Call Read_LCIC_WIM_CHK(cA_modeStartsByReSet, ChkmodeStartsByReSet, iModeStartsByReSet_BRD, iModeStartsByReSet_PC, "0", Me)
