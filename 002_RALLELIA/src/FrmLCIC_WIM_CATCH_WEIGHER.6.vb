@@ -125,7 +125,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
         ' neither is accepted if it contains "LCIC-WIM/V4.".
         sLookVer = "CAW-mode"
         iLoc = sValid_Version.IndexOf(sLookVer)
-        sValid_Version_end = sValid_Version.Substring(0, iLoc + sLookVer.Length())
+        sValid_Version_end = sValid_Version
         If (iLoc >= 0) Then
             sValid_Version_end = sValid_Version.Substring(0, iLoc + sLookVer.Length())
         Else
@@ -148,6 +148,9 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
                 ' Cuts the shown name at the first NUL character between N_Flag_N_W and index 20.
                 ' If none is found, the earlier text is kept.
                 Do
+                    If (i >= sValid_Version.Length) Then
+                        Exit Do
+                    End If
                     Dim c As String = sValid_Version.Substring(i, 1)
                     If (Asc(c) = 0) Then
                         sValid_Version_end = sValid_Version.Substring(0, i)
@@ -424,7 +427,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 
             LastPath = openFileDialog1.FileName
             iExtLoc = LastPath.LastIndexOf(".")
-            If (iExtLoc < 0) Then
+            If (iExtLoc <= LastPath.LastIndexOf("\")) Then
                 LastPath = LastPath + ".txt"
             End If
 
