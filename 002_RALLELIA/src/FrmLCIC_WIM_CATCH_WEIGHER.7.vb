@@ -657,15 +657,18 @@ str_MULTI_RAZFactor:
         Catch ex
             ProgressBar1.Value = ProgressBar1.Maximum
             Delay(100)
-            ' On failure, a trailer is written, the file is closed, and a copy goes to the
-            ' automatic file name, overwriting any file already there. The function then returns
-            ' False.
-            PrintLine(FNum, "Produced by VELLENO")
-            FileClose(FNum)
+            ' On failure, a trailer is written and the file is closed if it is still open, and a
+            ' copy of the file, if there is one, goes to the automatic file name, overwriting any
+            ' file already there. The function then returns False.
+            Try
+                PrintLine(FNum, "Produced by VELLENO")
+                FileClose(FNum)
+            Catch
+            End Try
             ProgressBar1.Visible = False
             LogCaW_Auto_Name = LastPath & AutoFileName
             LogCaW_Auto_Name_Message = "Log file is saving to file: " & LogCaW_Auto_Name
-            File.Copy(LogCaW_File_Name, LogCaW_Auto_Name, True)
+            If File.Exists(LogCaW_File_Name) Then File.Copy(LogCaW_File_Name, LogCaW_Auto_Name, True)
             Delay(500)
             Return False
         End Try
