@@ -98,18 +98,22 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
                     txt_Box_OldValue_Int = iiValue                 '20090518 - If first char = "0" and value = "0" after calc. float => strip the 1st "0" and so error appear. But this error don't matter  20070323
 
                     ' The typed value is compared with the value read from the board. A differing
-                    ' value turns gray and adds 10 steps to the save progress; a matching one
-                    ' turns white and takes them back.
+                    ' value turns gray and, when the field was not gray yet, adds 10 steps to the
+                    ' save progress; a matching one turns white and takes back steps it had added.
                     If (txt_Box_OldValue_Int <> OldValue) Then
+                        If (Not sender.backcolor.Equals(System.Drawing.Color.LightGray)) Then
+                            SaveToBoardCounter += 1
+                            ProgressBar_max += 10  'Save one parameter in PC but 10 parameters in board
+                        End If
                         sender.backcolor = System.Drawing.Color.LightGray
                         Data1_are_changed_Flag = True
-                        SaveToBoardCounter += 1
-                        ProgressBar_max += 10  'Save one parameter in PC but 10 parameters in board
                     Else
                         Data1_are_changed_Flag = False
+                        If (sender.backcolor.Equals(System.Drawing.Color.LightGray)) Then
+                            SaveToBoardCounter -= 1
+                            ProgressBar_max -= 10  '20171128
+                        End If
                         sender.backcolor = System.Drawing.Color.White
-                        SaveToBoardCounter -= 1
-                        ProgressBar_max -= 10  '20171128
                     End If
 
                     Are_data_changed(0)
