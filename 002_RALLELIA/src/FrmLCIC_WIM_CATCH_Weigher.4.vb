@@ -432,8 +432,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
     ''' Returns 0 only after the board answers "n" with exactly "#&lt;address&gt;" and CR more than
     ''' three times in a row, so four matching replies are needed. For address 12 the expected reply
     ''' is "#12" plus CR, 4 characters long. A longer reply returns 2, a different one returns 1,
-    ''' and an exception returns 3. An empty read ends the loop and the function then returns the
-    ''' Integer default 0, the same value as a confirmed address.
+    ''' and an exception returns 3. An empty read returns 1, the same value as a different reply.
     ''' </summary>
     Function Command_n_(ByVal Rs485adr As Integer) As Integer
         Dim Answer_str As String
@@ -471,7 +470,7 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
                     End If
 
                 Else
-                    Exit While
+                    Return 1
                 End If
             End While
 
@@ -625,6 +624,7 @@ NextTime:
                             Return sTotalStream
                         End If
 
+                        If iTotByte > 0 Then Continue While
                         iBusyAdr = iBusyAdr + 1
                         ' Up to two reopen attempts are made at the same baud rate before
                         ' Do_NewAtt is asked to try another rate.
@@ -763,7 +763,7 @@ NextTime:
         Dim i As Integer
         Dim sChkBox As Windows.Forms.CheckState
         Dim iNewMenu_Index As Integer = 0
-        Dim iAddr0_Index As Integer
+        Dim iAddr0_Index As Integer = -1
         iFirstRS485Address = iFirstRS485Address
 
         iPrev_RS485Address = iFirstRS485Address
