@@ -652,7 +652,7 @@ Public Class frmKeyBoardC
                 ' Strip the minus sign.
 
                 txtDigNumber.Text = cur.Replace("-", "")
-                iPointer = iPointer - 1
+                If iPointer > 0 Then iPointer = iPointer - 1
                 iCurLen = iCurLen - 1
 
             Else
@@ -1020,8 +1020,8 @@ Public Class frmKeyBoardC
         Next i
 
         If Virt_keyBoard_Numeric Then
-            LastLine_Top_Coordinate = cmdNumber(ciKeyMinus).Top
-            Me.Height = 15 * LastLine_Top_Coordinate
+            LastLine_Top_Coordinate = LbLErrMessage.Top + LbLErrMessage.Height
+            Me.Height = LastLine_Top_Coordinate + (Me.Height - Me.ClientSize.Height)
         Else
             ' The bottom row's top, 336, plus two button heights gives a form height of 418.
             LastLine_Top_Coordinate = cmdNumber(ciMaxSizeArrBtn).Top + 2 * cmdNumber(ciMaxSizeArrBtn).Height
@@ -1112,7 +1112,7 @@ Public Class frmKeyBoardC
                 If iTimerCounterVKD Mod 2 = 0 Then
                     LbLErrMessage.Left = LbLErrMessage.Left + 2
                 Else
-                    LbLErrMessage.Left = LbLErrMessage.Left + 2
+                    LbLErrMessage.Left = LbLErrMessage.Left - 2
                 End If
             End If
         End If
