@@ -42,6 +42,7 @@ Partial Public Class A2d_Weight
 
         Init_Resolution()
 
+        LBLWork.Text = "11"
         Read_LCIC_WIM("R5" + vbCr, LBLWork, "00", sResponse, "11")
         ' LBLWork is a shared scratch label that every Read_LCIC_WIM call overwrites, so its text
         ' must be used before the next read.
@@ -169,6 +170,7 @@ Partial Public Class A2d_Weight
         End If
 
 
+        LBLWork.Text = "0"
         Read_LCIC_WIM("R904" + vbCr, LBLWork, "0", sResponse, "0")
         BlockSize_SIM = CInt(LBLWork.Text)
         ' A block size of zero or less is replaced by ciDecimatorMax (1000), written with W904 and
