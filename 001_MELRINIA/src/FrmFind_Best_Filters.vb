@@ -1121,11 +1121,12 @@ Public Class FrmFind_Best_Filters
     End Sub
 
     Private Function WarningBeforeExit_FBF() As Boolean
+        Dim result As DialogResult
         Try
             Dim sStr As String
             sStr = sAreUsureUwant2ExitFromLCW
 
-            Dim result As DialogResult = MessageBox.Show(sStr, cAttention,
+            result = MessageBox.Show(sStr, cAttention,
             MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
             Refresh()
             If result = DialogResult.Yes Then
@@ -1135,7 +1136,7 @@ Public Class FrmFind_Best_Filters
                 Return False
             End If
         Catch ex As Exception
-            Return False
+            Return result = DialogResult.Yes
         End Try
     End Function
 #End Region
