@@ -95,7 +95,7 @@ case "${1:-}" in
     on_display dotnet test "$root/All.slnx" -m:1 "${@:2}"
     ;;
 MELRINIA | RALLELIA)
-    proj=$(ls "$root"/00?_"$1"/src/"$1".vbproj)
+    proj=$root/$1/src/$1.vbproj
     dotnet build "$proj" -nologo -v q
     build_stubs
     dir=$root/rundir/run
