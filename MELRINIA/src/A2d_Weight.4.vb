@@ -54,11 +54,11 @@ Partial Public Class A2d_Weight
         Dim lReadTickCount As Integer
           
         ' Activated fires every time the form regains focus, including after each message box
-        ' closes. bSetupStarted is set right away, so the setup below runs once and activations
-        ' while it shows a message box return here. The flag is set further down, once the
-        ' initial values are loaded.
+        ' closes. bSetupStarted is set right away, so the setup below runs once and every later
+        ' activation returns here. Activated_form_Flag is set further down, once the initial
+        ' values are loaded, for the handlers that wait for it.
         Static bSetupStarted As Boolean
-        If Activated_form_Flag = True Or bSetupStarted Then Exit Sub  '  Is the second time. Ignore it!
+        If bSetupStarted Then Exit Sub  '  Is the second time. Ignore it!
         bSetupStarted = True
 
 
