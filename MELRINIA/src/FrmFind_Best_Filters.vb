@@ -1384,6 +1384,7 @@ Public Class FrmFind_Best_Filters
                         Exit While
                     End If
                     Application.DoEvents()
+                    Exit While
                 End If
 
             End While
