@@ -450,11 +450,13 @@ Call_Read_LP_Array:
                     End If
                     Exit Sub
                 End If
+            Else
+                Add_to_ErrorLogFileName(sModule & " " & ppCaption & " " & s1)
+                Exit Sub
             End If
         End Try
-        ' A read that returns zero bytes lands here, as does any exception other than a timeout. A
-        ' new pass then starts with the retry counter reset, so only repeated timeouts end the
-        ' transfer.
+        ' A read that returns zero bytes lands here. A new pass then starts with the retry counter
+        ' reset.
         System.Windows.Forms.Application.DoEvents()
         GoTo Read_buffer_Array
 

@@ -30,9 +30,9 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
 
         iG = 0
 
-        ' The only way out of this Sub is the third timeout in a row. A read that returns no
-        ' characters, or any exception other than a timeout, ends the inner loops, and the outer
-        ' loop starts reading again with the retry count back at zero.
+        ' The third timeout in a row ends this Sub, and any other exception is logged and ends it.
+        ' A read that returns no characters ends the inner loops, and the outer loop starts reading
+        ' again with the retry count back at zero.
         Do
             Dim iFailReadFlag As Integer
             iFailReadFlag = 0
@@ -135,6 +135,9 @@ Partial Public Class FrmELRELIO_WIM_CATCH_WEIGHER
                             Exit Sub
                         End If
 
+                    Else
+                        Add_to_ErrorLogFileName(sModule & " " & sModuleLocal & " " & sTextString)
+                        Exit Sub
                     End If
                 End Try
                 Exit Do

@@ -99,6 +99,14 @@ Public Class OperateTests
             Dim g = IO.File.ReadAllLines(IO.Directory.GetFiles("HISTORY")(0))
             Assert.Contains(g, Function(l) l.StartsWith("Weight: "))
             Assert.True(g.Count(Function(l) System.Text.RegularExpressions.Regex.IsMatch(l, "^\d+ -?\d")) > 100)
+            ' A port error other than a timeout ends the transfer instead of reading again forever.
+            f.TimerMainLoop.Enabled = False
+            m_CommPort.Close()
+            Dim returned = False
+            Assert.True(h.Run(Sub()
+                                  f.Do_Buffers_Array()
+                                  returned = True
+                              End Sub, Function() returned, 5000))
         End Using
     End Sub
 
