@@ -73,8 +73,8 @@ Partial Public Class A2d_Weight
                     Me.Refresh()
                     F_SEL_PRT.Refresh()
                     ' "t" is sent once. "x" is then repeated until a reply contains "Exit from" or
-                    ' "ms=". There is no retry limit, so the loop ends only on such a reply or an
-                    ' exception.
+                    ' "ms=", an exception, or 800 ms waits per "x" passing the mode's sMessageTime,
+                    ' which returns 3.
                     m_CommPort.WriteCOM("t")
                     Thread.Sleep(200)
                     While True
@@ -109,10 +109,12 @@ Partial Public Class A2d_Weight
                             Thread.Sleep(sSleepTime)
                         End If
 Loop_1:
+                        sSleepingTime += sTotalTime
+                        If sSleepingTime > sMessageTime Then Return 3
                     End While
                 Catch ex As Exception
-                    ' After an exception the port is reopened and polling continues. The bar moves
-                    ' in steps of 10 but never reaches its Maximum.
+                    ' After an exception the port is reopened and polling continues in the time
+                    ' left. The bar moves in steps of 10 but never reaches its Maximum.
                     m_CommPort.Close()
                     m_CommPort.Open(m_LCICPort, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, iPortBufferSize)
                     While True
@@ -139,6 +141,8 @@ Loop_1:
                             If ProgressBar0.Value + 10 < ProgressBar0.Maximum Then ProgressBar0.Value = ProgressBar0.Value + 10
                             Thread.Sleep(sSleepTime)
                         End If
+                        sSleepingTime += sTotalTime
+                        If sSleepingTime > sMessageTime Then Return 3
                     End While
                 End Try
                 F_SEL_PRT.Refresh()
