@@ -24,7 +24,8 @@ Partial Public Class A2d_Weight
     ''' <summary>
     ''' Converts DATA\FileName.tmp into a full data file and a min/max preview file. Returns False
     ''' when the scan file is missing, when it only copies the last results under a chosen name, or
-    ''' when the scan holds no readings. Any exception is logged and it still returns True.
+    ''' when the scan holds no readings. Any exception closes the files, is logged, and it still
+    ''' returns True.
     ''' </summary>
     Private Function Do_Graph_File() As Boolean
         'show graph for selected file
@@ -336,10 +337,10 @@ Partial Public Class A2d_Weight
 
             Dim iStep As Integer
             ' The bar moves in about 50 steps. For example, 10000 samples give a step of 200 kept
-            ' readings.
-            iStep = CInt(NumberOf_Wgt / 50)
+            ' readings; fewer than 25 samples, or none given, step by 1.
+            iStep = Max(1, CInt(NumberOf_Wgt / 50))
             ProgressBar0.Value = 0
-            ProgressBar0.Maximum = ProgressBar0.Maximum
+            ProgressBar0.Maximum = NumberOf_Wgt
 
             iLenBefore_3 = 0
             Readings1 = 0
@@ -521,7 +522,7 @@ Line_114:
                 If iStep > 0 Then
                     If Readings3 Mod iStep = 0 Then
                         Application.DoEvents()
-                        If ProgressBar0.Value > ProgressBar0.Maximum Then
+                        If ProgressBar0.Value + iStep > ProgressBar0.Maximum Then
                         Else
                             ProgressBar0.Value += iStep
                         End If
@@ -684,6 +685,7 @@ Line_238:
         Catch ex As Exception
             Dim i2 As Integer
             i2 = iFirstReading
+            FileClose(fil, fil_out, fil_out2)
             Add_to_ErrorLogFileName(sModule & "Sub  Do_Graph_File()   ex(2) =" & ex.Message)
         End Try
 

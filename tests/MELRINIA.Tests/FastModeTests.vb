@@ -44,6 +44,20 @@ Public Class FastModeTests
         End Using
     End Sub
 
+    ' A scan the graphing stops on (a header line under 13 characters) leaves none of its files open.
+    <Fact>
+    Public Sub Graph_file_that_fails_leaves_no_file_open()
+        Using h As New BoardHarness("mel-graph-error")
+            Dim f As New A2d_Weight, tmp = Path.Combine("DATA", "FileName.tmp")
+            Directory.CreateDirectory("DATA")
+            File.WriteAllLines(tmp, {"note", "end", "Res:1", "Unit:kg", "short", "1"})
+            f.MenuDoGraphFile.PerformClick()
+            Using New FileStream(tmp, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            End Using
+            f.Dispose()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Stop_during_the_read_back_aborts_it()
         Using h As New BoardHarness("mel-abort", Items)
