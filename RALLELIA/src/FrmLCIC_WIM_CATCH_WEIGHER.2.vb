@@ -193,6 +193,7 @@ NewPath:
         Else
             If sCard_version.IndexOf("CAW-mode") < 0 Then
                 System.Windows.Forms.MessageBox.Show("This application does not support this board." & vbCrLf & "The application will terminate.", "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                End
             End If
         End If
 
@@ -694,8 +695,8 @@ RS485Address0:
 
             Init_ExtFTR_WGT()
 
-            ' If starting the loop fails, the debugger breaks, but the main loop timer is still
-            ' enabled.
+            ' If the first pass of the loop fails, the error is logged and the timer still starts the
+            ' loop, whose passes handle port errors themselves.
             Try
                 Try
 
@@ -703,7 +704,7 @@ RS485Address0:
                     Call Do_Big_V()
 
                 Catch exp As Exception
-                    System.Diagnostics.Debugger.Break()
+                    Add_to_ErrorLogFileName(sModule & " do_A2D_WGT: " & exp.Message)
                 End Try
 
                 TimerMainLoop.Enabled = True
